@@ -1,0 +1,435 @@
+Imports System.IO
+Imports System.Net
+Imports System.Net.Sockets
+Imports System.Text
+Imports ZedGraph
+
+Partial Public Class FormMain
+    Inherits System.Windows.Forms.Form
+
+
+#Region "SYSTEM VARIABLES"
+
+
+#End Region
+#Region "USER ENVIRONMENT VARIABLES DEFAULTS"
+
+    Public Const LAST_POINT = 1023
+
+#End Region
+#Region "DATASTORAGE FUNCTIONS"
+
+
+    Public Function StoreCurve(ByVal dir As String, ByVal filename As String, ByVal curve As oCurve) As Integer
+
+        Dim curve_file As StreamWriter
+        If Not Directory.Exists(dir) Then Return 1
+        If File.Exists(dir & filename & ".crv") Then Return 3
+        Try
+            curve_file = File.CreateText(dir & curve.CurveName & ".crv")
+            For n = 0 To LAST_POINT
+                curve_file.WriteLine("{0,11:###0.000000}" & vbTab & "{1,11:###0.000000}", curve.Vcurve(n), curve.Icurve(n))
+            Next
+            curve_file.WriteLine("{0,11:#0.000000}" & vbTab & "{1,11:#0.000000}" & vbTab & "{2,11:#0.000000}", curve.Vcoef, curve.Pcoef, curve.Kcoef)
+            curve_file.Close()
+        Catch err As Exception
+            Return 4
+        End Try
+        Return 0
+    End Function
+
+    Public Function LoadCurveFromDisk(ByVal dir As String, ByVal curve As oCurve) As Integer
+
+        Dim curve_file As StreamReader
+        Dim res() As String
+        Try
+            curve_file = File.OpenText(dir & curve.CurveName & ".crv")
+        Catch err As Exception
+            Return 2
+        End Try
+        Try
+            For n = 0 To LAST_POINT
+                res = Split(curve_file.ReadLine, Chr(9))
+                If res.Count <> 2 Then Return 5
+                curve.Vcurve(n) = CDbl(res(0))
+                curve.Icurve(n) = CDbl(res(1))
+                curve.Pcurve(n) = curve.Vcurve(n) * curve.Icurve(n)
+            Next
+            res = Split(curve_file.ReadLine, vbTab)
+            curve.Vcoef = CDbl(res(0))
+            curve.Pcoef = CDbl(res(1))
+            If res.Count = 3 Then
+                curve.Kcoef = CDbl(res(2))
+            Else
+                curve.Kcoef = DefaultKfactor
+            End If
+        Catch err As Exception
+            Return 5
+        End Try
+        curve_file.Close()
+        Return 0
+    End Function
+    Public Sub UpdateCurveNumbers(ByVal panel As FlowLayoutPanel)
+
+        Dim n As Integer
+        Dim curve As oCurve
+        Dim a As Integer
+        Dim suffix As String
+        Dim chan As BelmeRixLink
+        Dim Np As Object
+        Dim array As oArray
+        Dim CellControl As CellControl
+
+        'Private controls arranged by rows
+        For a = 0 To (panel.Controls.Count - 1)
+            panel.Controls(a).Controls("lbNumber").Text = CStr(a + 1)
+            dgCurves.Rows(a).Cells(0).Value = (a + 1)
+        Next
+        Select Case panel.Controls.Count
+            Case 1
+                suffix = " CURVE"
+            Case Else
+                suffix = " CURVES"
+        End Select
+        slbCurves.Text = CStr(panel.Controls.Count) & suffix
+
+        For a = 0 To ChannelsPool.Count - 1
+            chan = ChannelsPool(a)
+            Np = ChannelsPanel.Controls(a + 1)
+            For n = 0 To CurvePool.Count - 1
+                curve = CurvePool(n)
+                If curve.CurveName = chan.CurveName Then
+                    Np.CurveNum = n + 1
+                    Np.Update()
+                    Exit For
+                End If
+            Next
+            'Chech if curve popped out; reset if yes
+            If n = CurvePool.Count And chan.CurveName <> "C.0" Then
+                ExecuteCurve(0, a + 1, True)
+                Np.CurveNum = 0
+                Np.Update()
+                If Np.TileSelected Then
+                    IVcurve.Clear()
+                    VPcurve.Clear()
+                    RtChartIV.Refresh()
+                End If
+            End If
+        Next
+        If ArrayPool.Count > 0 Then
+            For Each ArrayControl As ArrayControl In ArrayPanel.Controls
+                array = ArrayPool(ArrayControl.TabIndex)
+                For Each CellControl In ArrayControl.pnArray.Controls
+                    n = 0
+                    If CellControl.Cnum > 0 Then
+                        curve = array.CalcArray(CellControl.N, CellControl.Snum - 1)
+                        For n = 0 To CurvePool.Count - 1
+                            If CurvePool(n).CurveName = curve.CurveName Then
+                                CellControl.Cnum = n + 1
+                                CellControl.UpdateCell()
+                                Exit For
+                            End If
+                        Next
+                        If n = CurvePool.Count Then
+                            CellControl.Cnum = 0
+                            CellControl.UpdateCell()
+                            array.CalcArray(CellControl.N, CellControl.Snum - 1) = New oCurve
+                        End If
+                    End If
+                Next
+                If array.ArrayName = ChartResults.zdGraph.GraphPane.Title.Text Then UpdatePreview(ArrayControl.TabIndex)
+            Next
+        End If
+    End Sub
+    Public Function LoadProfile(ByVal dir As String, ByVal profile As oProfile) As Integer
+        Dim profile_file As StreamReader
+        Dim res() As String
+        Dim E As New ArrayList
+        Dim T As New ArrayList
+
+        Try
+            profile_file = File.OpenText(dir & profile.Name & ".irtp")
+        Catch err As Exception
+            Return 2
+        End Try
+
+        Try
+            Do While Not profile_file.EndOfStream
+                res = Split(profile_file.ReadLine, Chr(9))
+                If res.Count <> 2 Then Return 5
+                E.Add(CDbl(res(0)))
+                T.Add(CDbl(res(1)))
+            Loop
+        Catch err As Exception
+            Return 5
+        End Try
+        profile_file.Close()
+
+        ReDim profile.E(E.Count - 1), profile.T(E.Count - 1), profile.Time(E.Count - 1), profile.Speed(E.Count - 1)
+        E.CopyTo(profile.E)
+        T.CopyTo(profile.T)
+        For n = 0 To E.Count - 1
+            profile.Time(n) = n
+        Next
+        Return 0
+    End Function
+
+    Public Sub UpdateProfileNumbers(ByVal panel As FlowLayoutPanel)
+
+        Dim n As Integer
+        Dim a As Integer
+        Dim suffix As String
+        Dim chan As BelmeRixLink
+        Dim Np As Object
+
+        'Private controls arranged by rows
+        For a = 0 To (panel.Controls.Count - 1)
+            panel.Controls(a).Controls("lbNumber").Text = CStr(a + 1)
+            dgProfiles.Rows(a).Cells(0).Value = (a + 1)
+        Next
+        Select Case panel.Controls.Count
+            Case 1
+                suffix = " PROFILE"
+            Case Else
+                suffix = " PROFILES"
+        End Select
+        slbProfiles.Text = CStr(panel.Controls.Count) & suffix
+
+        For a = 0 To ChannelsPool.Count - 1
+            chan = ChannelsPool(a)
+            Np = ChannelsPanel.Controls(a + 1)
+            For n = 0 To ProfilePool.Count - 1
+                If CType(ProfilePool(n), oProfile).Name = chan.ProfileName Then
+                    chan.ProfileId = n + 1
+                    Np.ProfNum = n + 1
+                    Np.Update()
+                    dgDynamic.Rows(a + 1).Cells(1).Value = "P" & Np.ProfNum
+                    dgDynamic.Rows(a + 1).Cells(4).Value = SpeedId(n)
+                    Exit For
+                End If
+            Next
+            'Chech if profile popped out; reset if yes
+            If n = ProfilePool.Count And chan.ProfileName <> "P.0" Then
+                chan.ProfileId = 0
+                chan.ProfileName = "P.0"
+                chan.Time = 0
+                chan.Offset = 0
+                Np.ProfNum = 0
+                Np.Update()
+                dgDynamic.Rows(a + 1).Cells(1).Value = Nothing
+                dgDynamic.Rows(a + 1).Cells(3).Value = 0
+                dgDynamic.Rows(a + 1).Cells(4).Value = 1
+                SpeedId(a) = 1
+                UpdateTimerDisplay(a + 1)
+                If Np.TileSelected Then
+                    ETcurve.Clear()
+                    TTcurve.Clear()
+                    MarkerCurve.Clear()
+                    RtChartET.Refresh()
+                End If
+
+            End If
+        Next
+    End Sub
+    Public Sub InitDirectories()
+        Dim filename() As String
+        Dim a As Integer
+        Dim n As Integer
+
+        Directory.SetCurrentDirectory(AppDomain.CurrentDomain.BaseDirectory)
+        Try
+            If Not Directory.Exists(DefaultCurveDir) Then Directory.CreateDirectory(DefaultCurveDir)
+            If Not Directory.Exists(DefaultProfileDir) Then Directory.CreateDirectory(DefaultProfileDir)
+            If Not Directory.Exists(DefaultDatalogDir) Then Directory.CreateDirectory(DefaultDatalogDir)
+            If Not Directory.Exists(DefaultSessionsDir) Then Directory.CreateDirectory(DefaultSessionsDir)
+
+            Try
+                filename = Directory.GetFiles("Resources", "*.crv", SearchOption.TopDirectoryOnly)
+            Catch err As Exception
+                MessageBox.Show(err.Message)
+            End Try
+            For a = 0 To filename.Length - 1
+                n = filename(a).LastIndexOf("\")
+                filename(a) = filename(a).Substring(n + 1, filename(a).Length - n - 1)
+                If Not File.Exists(DefaultCurveDir & filename(a)) Then
+                    Try
+                        File.Copy("Resources\" & filename(a), DefaultCurveDir & filename(a))
+                    Catch err As Exception
+                        MessageBox.Show(err.Message)
+                    End Try
+                End If
+            Next
+
+            filename = Directory.GetFiles("Resources", "*.irtp", SearchOption.TopDirectoryOnly)
+            For a = 0 To filename.Length - 1
+                n = filename(a).LastIndexOf("\")
+                filename(a) = filename(a).Substring(n + 1, filename(a).Length - n - 1)
+                If Not File.Exists(DefaultProfileDir & filename(a)) Then File.Copy("Resources\" & filename(a), DefaultProfileDir & filename(a))
+            Next
+
+            filename = Directory.GetFiles("Resources", "*.irtt", SearchOption.TopDirectoryOnly)
+            For a = 0 To filename.Length - 1
+                n = filename(a).LastIndexOf("\")
+                filename(a) = filename(a).Substring(n + 1, filename(a).Length - n - 1)
+                If Not File.Exists(DefaultProfileDir & filename(a)) Then File.Copy("Resources\" & filename(a), DefaultProfileDir & filename(a))
+            Next
+
+            If Not Directory.Exists(DefaultConfigDir) Then Directory.CreateDirectory(DefaultConfigDir)
+
+
+            If Not File.Exists(DefaultConfigDir & "dhcpsrv.exe") Then File.Copy("Resources\dhcpsrv.exe", DefaultConfigDir & "dhcpsrv.exe")
+            If Not File.Exists(DefaultConfigDir & "dhcpsrv.ini") Then File.Copy("Resources\dhcpsrv.ini", DefaultConfigDir & "dhcpsrv.ini")
+
+            If Not File.Exists(DefaultConfigDir & "Simulated system channels.txt") Then File.Copy("Resources\Simulated system channels.txt", DefaultConfigDir & "Simulated system channels.txt")
+            If Not File.Exists(DefaultConfigDir & "Simulated system settings.txt") Then File.Copy("Resources\Simulated system settings.txt", DefaultConfigDir & "Simulated system settings.txt")
+            If Not File.Exists(DefaultConfigDir & DefaultSerial) Then File.Copy("Resources\Serial.txt", DefaultConfigDir & DefaultSerial)
+            If Not File.Exists(DefaultConfigDir & EN50530CoefsFile) Then File.Copy("Resources\" & EN50530CoefsFile, DefaultConfigDir & EN50530CoefsFile)
+
+        Catch err As Exception
+            MsgBox("Access to the system disk was denied.", MsgBoxStyle.Critical, "Creating default directories")
+            Me.Close()
+        End Try
+
+    End Sub
+
+    Public Sub InitScpiListener()
+        oScpiReceive = AddressOf ScpiReceive
+        oAccept = AddressOf ScpiAccept
+        ScpiListener = New TcpListener(ScpiIP, ScpiPort)
+        ScpiListener.Start(0)
+        iAccept = ScpiListener.Server.BeginAccept(oAccept, Nothing)
+    End Sub
+
+
+    Public Sub ScpiReceive()
+        Dim rxBytes As Integer = 0
+        Try
+            rxBytes = ScpiSocket.EndReceive(iScpiReceive)
+        Catch err As Exception
+
+        End Try
+
+        If rxBytes = 0 Then
+            OnlineStatus = False
+            Me.BeginInvoke(oUpdateStatusLine)
+            iAccept = ScpiListener.Server.BeginAccept(oAccept, Nothing)
+        End If
+    End Sub
+
+    Public Sub ScpiAccept()
+        ScpiSocket = ScpiListener.Server.EndAccept(iAccept)
+        ScpiSocket.ReceiveBufferSize = 32768
+        OnlineStatus = True
+        Me.BeginInvoke(oUpdateStatusLine)
+        iScpiReceive = ScpiSocket.BeginReceive(ScpiPeek, 0, 255, SocketFlags.OutOfBand, oScpiReceive, Nothing)
+    End Sub
+
+    Public Sub UpdateStatusLine()
+        If OnlineStatus Then
+            slbOnline.Text = "ONLINE"
+        Else
+            slbOnline.Text = "OFFLINE"
+        End If
+        If RemoteStatus Then
+            slbRemote.Text = "REMOTE"
+        Else
+            slbRemote.Text = "LOCAL"
+        End If
+    End Sub
+    Public Sub ScpiMonitor(ByVal cmd As String)
+       If ScpiTrafficForm.Visible = True Then ScpiTrafficForm.rtbScpiTraffic.AppendText(cmd)
+    End Sub
+    Public Sub ScpiParserThread()
+        Dim rxBytes As Integer
+        Dim RemMode As Boolean = True
+        Dim msg As String = Nothing
+        Dim cmdRx As String = Nothing
+        Dim a As String
+        Dim del() As Char = {Chr(10)}
+
+        Dim index As Integer
+        Dim N As Integer
+
+        ErrCode = -1
+        Do While ScpiThreadEnable
+            If ScpiSocket IsNot Nothing Then
+                If ScpiSocket.Available Then
+                    rxBytes = ScpiSocket.Receive(ScpiBuffer, SocketFlags.None)
+                    a = pcmd & Encoding.ASCII.GetString(ScpiBuffer, 0, rxBytes)
+                    pcmd = Nothing
+                    If a.Contains(vbCr) Then
+                        a = a.TrimEnd(del)
+                        Dim cmds() As String = a.Split(vbCr)
+                        N = cmds.Length
+                        For index = 0 To N - 1
+                            cmds(index) = cmds(index).TrimStart(ScpiTerminators)
+                        Next
+                        Do Until N = 0 OrElse cmds(N - 1) <> Nothing
+                            N -= 1
+                        Loop
+                        index = a.LastIndexOf(vbCr)
+                        If a.Length - index > 1 AndAlso N > 0 Then
+                            pcmd = cmds(N - 1)
+                            N -= 1
+                        End If
+                        cmdRx = Nothing
+                        For index = 0 To N - 1
+                            If cmds(index) <> Nothing And (Not cmds(index).StartsWith("'")) Then
+                                ScpiParserBuffer.Add(cmds(index))
+                                cmdRx &= cmds(index) & Chr(10)
+                            End If
+                        Next
+                        Me.BeginInvoke(oScpiMonitor, cmdRx)
+                    End If
+                End If
+            End If
+
+            If ErrCode = 0 Then
+                ScpiParserEnable = True
+                RemMode = False
+            End If
+            If ErrCode > 0 Then
+                ScpiParserEnable = True
+                RemMode = True
+            End If
+
+
+            If SystemResetInProgress Then
+                ResetInProgressTimer += 1
+
+                If ScpiBusy Then
+                    ResetInProgressTimer = 0
+                End If
+                If SystemDynamicMode Then
+                    ResetInProgressTimer = 0
+                End If
+                If ResetInProgressTimer > 100 Then
+                    SystemResetInProgress = False
+                    ResetInProgressTimer = 0
+
+                End If
+            End If
+
+            If ScpiParserEnable And (Not ScpiWaiActive) And (Not ScpiOpcQueryFlag) And (Not SystemResetInProgress) Then
+
+                If Not RemMode Then
+                    ScpiParserEnable = False
+                    ErrCode = -1
+                    Me.BeginInvoke(oScpiParseLine, msg, RemMode)
+                End If
+
+                If ScpiParserBuffer.Count > 0 And RemMode Then
+                    msg = ScpiParserBuffer.Item(0)
+                    ScpiParserBuffer.RemoveAt(0)
+                    ScpiParserEnable = False
+                    ErrCode = -1
+                    Me.BeginInvoke(oScpiParseLine, msg, RemMode)
+                End If
+            End If
+            Threading.Thread.Sleep(10)
+        Loop
+    End Sub
+
+#End Region
+
+End Class

@@ -1,0 +1,57 @@
+Partial Class FormMain
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents MainMenu As System.Windows.Forms.MenuStrip
+    Friend WithEvents IVcurveItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents LoadCurve As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ImportCurve As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CreateCurve As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ETProfileItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents LoadItem1 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents SystemItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ConfigureToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ResetToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents DebugToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents HelpItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents UserManualToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents AboutBelmeRixToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents StatusStrip1 As System.Windows.Forms.StatusStrip
+    Friend WithEvents slbStatus As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents tabMain As System.Windows.Forms.TabControl
+    Friend WithEvents tabIV As System.Windows.Forms.TabPage
+    Friend WithEvents tabSC As System.Windows.Forms.TabPage
+    Friend WithEvents IvCurvePanel As System.Windows.Forms.FlowLayoutPanel
+    Friend WithEvents RemoveItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents AllItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents SelectedItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents Label1 As System.Windows.Forms.Label
+    Friend WithEvents slbCurves As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents slbProfiles As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents Label2 As System.Windows.Forms.Label
+    Friend WithEvents ArrayPanel As System.Windows.Forms.FlowLayoutPanel
+    Friend WithEvents ProfilePanel As System.Windows.Forms.FlowLayoutPanel
+    Friend WithEvents Label3 As System.Windows.Forms.Label
+    Friend WithEvents HardwareLinkToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents PIDCoefficientsToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents FileToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents SaveTestSessionToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents LoadTestSessionToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents Label4 As System.Windows.Forms.Label
+    Friend WithEvents ResultsPanel As System.Windows.Forms.Panel
+    Friend WithEvents RemoveToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents AllToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents SelectedToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ArrayToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents AddToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents RemoveToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents AllToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents SelectedToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents slbArrays As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents slbRemote As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents slbOnline As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents ShowSCPITrafficToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents SplitContainer1 As System.Windows.Forms.SplitContainer
+    Friend WithEvents ChannelsPanel As System.Windows.Forms.FlowLayoutPanel
+    Friend WithEvents RtChartMpp As ZedGraph.ZedGraphControl
+    Friend WithEvents RtChartIV As ZedGraph.ZedGraphControl
+End Class
