@@ -160,7 +160,7 @@ Public Class BelmeRixLinkETS
         If ILenable Then buf(4) = buf(4) Or &H1
         ' The group-master bit is sent only when this unit is group master and DIP switch bit 5 is
         ' set.
-        If (GroupStatus = AnalogGroupStatus.GroupModeMaster) And (DipSwitch And &H20) Then
+        If (GroupStatus = Grouping.GROUP_PARALLEL) And (DipSwitch And &H20) Then
             buf(4) = buf(4) Or &H20
         End If
 
@@ -409,11 +409,11 @@ Public Class BelmeRixLinkETS
         ' Floor current: MIN_I times the last curve point's current, scaled by GroupShare on a
         ' group master, and never below MaxIsc * MIN_I.
         pmin = IcurveTrans(_points - 1) * MIN_I
-        If GroupStatus = AnalogGroupStatus.GroupModeMaster Then pmin *= GroupShare
+        If GroupStatus = Grouping.GROUP_PARALLEL Then pmin *= GroupShare
         If pmin < (MaxIsc * MIN_I) Then pmin = MaxIsc * MIN_I
         ' A slave that is not group master gets a flat table. Every entry is the code for
         ' SeriesModeSlavesCurrentMult times the last point's current, capped at &HFFFF.
-        If (GroupStatus = AnalogGroupStatus.GroupModeSlave) And Not GroupMaster Then
+        If (GroupStatus = Grouping.GROUP_SERIES) And Not GroupMaster Then
             Dim imin As Integer
             imin = (FormMain.SeriesModeSlavesCurrentMult * IcurveTrans(_points - 1) - IadcOffset) / IadcGain
             If imin > &HFFFF Then imin = &HFFFF
@@ -428,10 +428,10 @@ Public Class BelmeRixLinkETS
         ' A slave that is group master shifts every voltage down by VcurveTrans(0) * (1 -
         ' GroupShare), clamped at 0. For example, 40 and 0.25 give a shift of 30, so 35 becomes 5
         ' and 20 becomes 0. A master scales the currents by GroupShare instead.
-        If (GroupStatus = AnalogGroupStatus.GroupModeSlave) And GroupMaster Then
+        If (GroupStatus = Grouping.GROUP_SERIES) And GroupMaster Then
             Ioffs = VcurveTrans(0) * (1 - GroupShare)
         End If
-        If GroupStatus = AnalogGroupStatus.GroupModeMaster Then
+        If GroupStatus = Grouping.GROUP_PARALLEL Then
             Voffs = GroupShare
         End If
         For i = 0 To _points - 1
@@ -849,7 +849,7 @@ Public Class BelmeRixLinkETS_LIN
         Dim v, ival, itw, vsh As Double
 
         samplesperpacket = _points / 2
-        If (GroupStatus = AnalogGroupStatus.GroupModeSlave) And Not GroupMaster Then
+        If (GroupStatus = Grouping.GROUP_SERIES) And Not GroupMaster Then
             'fixed current
             j = ((VcurveTrans(0) * GroupShare) - VadcOffset) / VadcGain
             ' The first half is pinned at &HFFFF; the second half holds the voltage code for
@@ -866,10 +866,10 @@ Public Class BelmeRixLinkETS_LIN
         Ioffs = 0
         Voffs = 1
         ' Same voltage shift and current scaling as in BelmeRixLinkETS.CreateIcurveBuffer.
-        If (GroupStatus = AnalogGroupStatus.GroupModeSlave) And GroupMaster Then
+        If (GroupStatus = Grouping.GROUP_SERIES) And GroupMaster Then
             Ioffs = VcurveTrans(0) * (1 - GroupShare)
         End If
-        If GroupStatus = AnalogGroupStatus.GroupModeMaster Then
+        If GroupStatus = Grouping.GROUP_PARALLEL Then
             Voffs = GroupShare
         End If
         For i = 0 To _points - 1

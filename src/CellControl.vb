@@ -3,6 +3,12 @@
 ''' </summary>
 Public Class CellControl
 
+    ' Kinds a dragged {kind, number} payload carries (ChartControl, FormMain.12 grids).
+    Enum dragDropType
+        Curve = 1
+        Profile = 2
+    End Enum
+
     Public N, Snum, Cnum, Pnum As Integer
     Public Selected As Boolean = False
     Public Diode As Boolean = True

@@ -4,12 +4,19 @@ Imports ZedGraph
 Partial Public Class FormMain
     Inherits System.Windows.Forms.Form
 
+    Public Const HPSP3_MODEL = BelmeRixLink.Models.ETS_LIN, HPSP4_MODEL = BelmeRixLink.Models.HPW
+    Public Const VSM_CHANNEL_UNGROUPED = BelmeRixLink.Grouping.GROUP_NONE, VSM_CHANNEL_PARALLELED_POWER = BelmeRixLink.Grouping.GROUP_PARALLEL, VSM_CHANNEL_PARALLELED_CURRENT = BelmeRixLink.Grouping.GROUP_SERIES
+    ' ButtonStatus codes (FormMain.8): 0 off, 1 request pending, 2 on.
+    Public Const VSM_GENERIC_REQUEST = 1
+    ' Inputs bits (PvIn); emergency and HPW over-temperature are active low.
+    Public Const INP_EMERGENCY_BITMASK = PvIn.IN4, INP_OVP_BITMASK = PvIn.OVP, INP_FLT_BITMASK = PvIn.FLT, INP_DC_POWER_ON_BITMASK = PvIn.IN1
+    Public Const INP_OCP_BITMASK = PvIn.IN2, INP_OPP_BITMASK = PvIn.NU1, INP_OTP_BITMASK = PvIn.NU2, INP_OTP_HPSP4_BITMASK = PvIn.NU2
+    ' At a log interval of two cycles the records follow InterleaveFlag.
+    Public Const LOGRATE_2_INTERL = 2
+    ' Smallest EN 50530 fill factor (thin film FFU).
+    Public Const EN_MIN_FILL_FACTOR = 0.72
 
 
-    ''' <summary>
-    ''' Curve arrays are read at this index, so they need at least 1024 entries.
-    ''' </summary>
-    Public Const LAST_POINT = 1023
 
 
     ''' <summary>

@@ -8,7 +8,6 @@ Partial Public Class FormMain
     Inherits Form
 
     'RT curve windows
-    Public Const LAST_POINT = 1023
 
     Public Sub InitRealTimeGraphics()
 

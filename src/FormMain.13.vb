@@ -3,11 +3,6 @@ Imports ZedGraph
 Partial Public Class FormMain
     Inherits System.Windows.Forms.Form
 
-    ''' <summary>
-    ''' Index of the last sample, so curve arrays hold LAST_POINT + 1 = 1024 points.
-    ''' </summary>
-    Public Const LAST_POINT As Integer = 1023
-    Public Const StandardIrradiance As Double = 1000
 
 
     Public Sub AddCurveToFlowPanel(panel As FlowLayoutPanel, crv As oCurve, UpdateExisting As Boolean)

@@ -398,7 +398,7 @@ Partial Public Class FormMain
     Public Sub Cmd_ESRq()
 
         ' ESRreg is unsigned, so it is sent as a non-negative decimal.
-        ScpiSocket.Send(Text.Encoding.ASCII.GetBytes(CStr(ESRreg) + vbCrLf), SocketFlags.None)
+        ScpiSocket.Send(System.Text.Encoding.ASCII.GetBytes(CStr(ESRreg) + vbCrLf), SocketFlags.None)
 
     End Sub
 
@@ -407,7 +407,7 @@ Partial Public Class FormMain
         ' The identity reply has four comma-separated fields: maker, model, SystemSerialNumber and
         ' the assembly version. Encoding.ASCII replaces any non-ASCII character in the serial
         ' number with "?".
-        ScpiSocket.Send(Text.Encoding.ASCII.GetBytes("Cyrivik PPD,BelmeRix," + SystemSerialNumber + "," + My.Application.Info.Version.ToString + vbCrLf), SocketFlags.None)
+        ScpiSocket.Send(System.Text.Encoding.ASCII.GetBytes("Cyrivik PPD,BelmeRix," + SystemSerialNumber + "," + My.Application.Info.Version.ToString + vbCrLf), SocketFlags.None)
 
     End Sub
 
@@ -464,7 +464,7 @@ Partial Public Class FormMain
             errString = CStr(ErrorQueue(0))
             ErrorQueue.RemoveAt(0)
         End If
-        ScpiSocket.Send(Text.Encoding.ASCII.GetBytes(errString + vbCrLf), SocketFlags.None)
+        ScpiSocket.Send(System.Text.Encoding.ASCII.GetBytes(errString + vbCrLf), SocketFlags.None)
 
     End Sub
 
@@ -485,7 +485,7 @@ Partial Public Class FormMain
     Public Sub Cmd_SYST_REMq()
         ' CInt(True) is -1 in Visual Basic, so Math.Abs turns the answer into "1" for remote and
         ' "0" for local.
-        ScpiSocket.Send(Text.Encoding.ASCII.GetBytes(CStr(Math.Abs(CInt(RemoteStatus))) + vbCrLf), SocketFlags.None)
+        ScpiSocket.Send(System.Text.Encoding.ASCII.GetBytes(CStr(Math.Abs(CInt(RemoteStatus))) + vbCrLf), SocketFlags.None)
     End Sub
 
     ''' <summary>
@@ -505,7 +505,7 @@ Partial Public Class FormMain
     ''' Counts every channel in the pool, whatever the current selection.
     ''' </summary>
     Public Sub Cmd_SYST_CHAN_COUNq()
-        ScpiSocket.Send(Text.Encoding.ASCII.GetBytes(CStr(ChannelsPool.Count) + vbCrLf), SocketFlags.None)
+        ScpiSocket.Send(System.Text.Encoding.ASCII.GetBytes(CStr(ChannelsPool.Count) + vbCrLf), SocketFlags.None)
     End Sub
 
     ''' <summary>
@@ -541,7 +541,7 @@ Partial Public Class FormMain
         ' is sent as "12,0,34". strResponse stays Nothing when no channel is selected, so there is
         ' nothing to trim in that case.
         strResponse = Microsoft.VisualBasic.Left(strResponse, strResponse.Length - 1)
-        ScpiSocket.Send(Text.Encoding.ASCII.GetBytes(strResponse + vbCrLf), SocketFlags.None)
+        ScpiSocket.Send(System.Text.Encoding.ASCII.GetBytes(strResponse + vbCrLf), SocketFlags.None)
 
     End Sub
 
@@ -569,7 +569,7 @@ Partial Public Class FormMain
         Next i
 
         strResponse = Microsoft.VisualBasic.Left(strResponse, strResponse.Length - 1)
-        ScpiSocket.Send(Text.Encoding.ASCII.GetBytes(strResponse + vbCrLf), SocketFlags.None)
+        ScpiSocket.Send(System.Text.Encoding.ASCII.GetBytes(strResponse + vbCrLf), SocketFlags.None)
 
     End Sub
 
@@ -594,7 +594,7 @@ Partial Public Class FormMain
         Next i
 
         strResponse = Microsoft.VisualBasic.Left(strResponse, strResponse.Length - 1)
-        ScpiSocket.Send(Text.Encoding.ASCII.GetBytes(strResponse + vbCrLf), SocketFlags.None)
+        ScpiSocket.Send(System.Text.Encoding.ASCII.GetBytes(strResponse + vbCrLf), SocketFlags.None)
 
     End Sub
 
@@ -619,13 +619,13 @@ Partial Public Class FormMain
         Next i
 
         strResponse = Microsoft.VisualBasic.Left(strResponse, strResponse.Length - 1)
-        ScpiSocket.Send(Text.Encoding.ASCII.GetBytes(strResponse + vbCrLf), SocketFlags.None)
+        ScpiSocket.Send(System.Text.Encoding.ASCII.GetBytes(strResponse + vbCrLf), SocketFlags.None)
 
     End Sub
 
     Public Sub Cmd_SYST_VERq()
         ' Always the same fixed version string, independent of the application version.
-        ScpiSocket.Send(Text.Encoding.ASCII.GetBytes("1999.0" + vbCrLf), SocketFlags.None)
+        ScpiSocket.Send(System.Text.Encoding.ASCII.GetBytes("1999.0" + vbCrLf), SocketFlags.None)
     End Sub
 
     ''' <summary>
@@ -667,7 +667,7 @@ Partial Public Class FormMain
         ' Each group master adds four comma-terminated fields, so the final comma is dropped. With
         ' no masters, "G.0," is trimmed to "G.0".
         strResponse = Microsoft.VisualBasic.Left(strResponse, strResponse.Length - 1)
-        ScpiSocket.Send(Text.Encoding.ASCII.GetBytes(strResponse + vbCrLf), SocketFlags.None)
+        ScpiSocket.Send(System.Text.Encoding.ASCII.GetBytes(strResponse + vbCrLf), SocketFlags.None)
 
     End Sub
 

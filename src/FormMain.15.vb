@@ -14,7 +14,6 @@ Partial Public Class FormMain
 
     'Global variables for interface remote control
 
-    Public Const StandardIrradiance As Double = 1000 'Standard irradiance value in W/m^2
 
     ''' <summary>
     ''' Every row is set to ungrouped with master 1. No measurement-in-progress check is made.

@@ -11,16 +11,9 @@ Partial Public Class FormMain
     'SCPI syntactic parameters, returned by parser
     'Channel list parameters
     'Globals
-    Public EmgGlobal As Boolean,
-    FltGlobal As Boolean,
-    OvpGlobal As Boolean,
-    CommLossGlobal As Boolean,
-    DeadGlobal As Boolean,
-    ClipGlobal As Boolean,
-    MpptMeasInProgress As Boolean
+    Public EmgGlobal As Boolean
     'Parameters
     'Irradiance parameters
-    Public Const StandardIrradiance = 1000.0#
     'real format
     'Logging vars
     ' MPPT vars
@@ -759,7 +752,7 @@ Partial Public Class FormMain
             If ChannelList(i) Then
                 oLocalChan = ChannelsPool(i)
                 If oLocalChan.MaxVoc > 0 Then
-                    If oLocalChan.Model = BelmeRixLink.oMODEL.DC Then
+                    If oLocalChan.Model = BelmeRixLink.Models.DCS Then
                         If AverageEx > 5 Then
                             ScpiAddError(15)
                             Exit Sub

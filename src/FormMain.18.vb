@@ -10,8 +10,6 @@ Partial Public Class FormMain
 
 #Region "Variables"
 
-    Public Const StandardIrradiance As Double = 1000
-    Public Const StandardTemperature As Double = 25
 
     'Datalogging ========================================
 

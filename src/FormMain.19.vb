@@ -8,8 +8,6 @@ Partial Public Class FormMain
     ''' <summary>
     ''' These are the irradiance and temperature given to every EN 50530 curve built or reset here.
     ''' </summary>
-    Public Const StandardIrradiance As Double = 1000
-    Public Const StandardTemperature As Double = 25
 #Region "SCPI частные подпрограммы"
     Public Sub Cmd_CURV_EN50530_SIM()
         Dim tenumerator As IEnumerator

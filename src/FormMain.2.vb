@@ -14,7 +14,6 @@ Partial Public Class FormMain
 #End Region
 #Region "USER ENVIRONMENT VARIABLES DEFAULTS"
 
-    Public Const LAST_POINT = 1023
 
 #End Region
 #Region "DATASTORAGE FUNCTIONS"

@@ -18,7 +18,6 @@ Partial Public Class FormMain
 
     'Simulation variables
 
-    Public Const StandardIrradiance As Double = 1000.0
 
     ' PV Simulator discovery
 
@@ -199,7 +198,7 @@ Partial Public Class FormMain
                         ' Only channels with MaxVoc > 0 that are masters or ungrouped are visited.
                         ' Non-master members are reached through their master's list, so none is
                         ' handled twice.
-                        If .MaxVoc > 0 And (.GroupMaster Or .GroupStatus = GroupedChannelUnit.Status.Ungrouped) Then
+                        If .MaxVoc > 0 And (.GroupMaster Or .GroupStatus = BelmeRixLink.Grouping.GROUP_NONE) Then
                             ' Start sim for group master only
                             If .GroupMaster Then
                                 For Each MemberId As Object In .GroupChannelList
@@ -239,7 +238,7 @@ Partial Public Class FormMain
                 Dim ChNum As Integer
                 For k As Integer = 0 To ChannelsPool.Count - 1
                     With CType(ChannelsPool(k), BelmeRixLink)
-                        If .MaxVoc > 0 And (.GroupMaster Or .GroupStatus = GroupedChannelUnit.Status.Ungrouped) Then
+                        If .MaxVoc > 0 And (.GroupMaster Or .GroupStatus = BelmeRixLink.Grouping.GROUP_NONE) Then
                             If .GroupMaster Then
                                 For Each MemberId As Object In .GroupChannelList
                                     With CType(ChannelsPool(CType(MemberId, Integer)), BelmeRixLink)
@@ -288,7 +287,7 @@ Partial Public Class FormMain
                 With CType(ChannelsPool(i), BelmeRixLink)
                     ' Rows of non-master group members are skipped and keep whatever they showed
                     ' before.
-                    If .MaxVoc > 0 And (.GroupMaster Or .GroupStatus = GroupedChannelUnit.Status.Ungrouped) Then
+                    If .MaxVoc > 0 And (.GroupMaster Or .GroupStatus = BelmeRixLink.Grouping.GROUP_NONE) Then
                         ' Grid rows are offset by one because row 0 is the command row.
                         ThisRow = dgDynamic.Rows(i + 1)
                         If .Dynamic Then
@@ -409,7 +408,7 @@ Partial Public Class FormMain
 
         For k As Integer = 0 To ChannelsPool.Count - 1
             With CType(ChannelsPool(k), BelmeRixLink)
-                If .MaxVoc > 0 And (.GroupMaster Or .GroupStatus = GroupedChannelUnit.Status.Ungrouped) Then
+                If .MaxVoc > 0 And (.GroupMaster Or .GroupStatus = BelmeRixLink.Grouping.GROUP_NONE) Then
                     If .GroupMaster Then
                         For Each MemberId As Object In .GroupChannelList
                             With CType(ChannelsPool(CType(MemberId, Integer)), BelmeRixLink)
@@ -600,7 +599,7 @@ Partial Public Class FormMain
                 Else
                     ' A non-master group member ignores its own loop cell. Its loop state comes
                     ' only from its master.
-                    If .GroupStatus = GroupedChannelUnit.Status.Ungrouped Then .LoopMode = NewLoopState
+                    If .GroupStatus = BelmeRixLink.Grouping.GROUP_NONE Then .LoopMode = NewLoopState
                 End If
             End With
         End If

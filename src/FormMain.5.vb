@@ -11,8 +11,6 @@ Partial Public Class FormMain
     'Data pools
 
     'Series-grouping tolerances
-    Public Const StandardIrradiance As Double = 1000.0
-    Public Const StandardTemperature As Double = 25.0
 #Region "MPPT Measurements routine"
 
 #End Region

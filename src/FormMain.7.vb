@@ -8,7 +8,6 @@ Imports ZedGraph
 Partial Public Class FormMain
     Inherits System.Windows.Forms.Form
 
-    Public Const StandardIrradiance As Double = 1000
 
 
 #Region "Link-Group functions"

@@ -235,7 +235,7 @@ Partial Public Class FormMain
                 ' Isc is formatted with one decimal and cut to 4 characters, then a trailing dot
                 ' is dropped. For example, 12.34 gives "12.3", 123.4 gives "123" and 1234.5 gives
                 ' "1234".
-                Temp = Strings.Left(SasLink.GroupMaxIsc.ToString("F1"), 4)
+                Temp = Microsoft.VisualBasic.Left(SasLink.GroupMaxIsc.ToString("F1"), 4)
                 Temp = Temp.TrimEnd("."c)
                 If SasLink.Model = 4 Then
                     til.lbModel.Text = SasLink.GroupMaxVoc & "V " & Temp & "A " & SasLink.GroupMaxPower & "kW"
