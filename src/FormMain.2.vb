@@ -10,10 +10,108 @@ Partial Public Class FormMain
 
 #Region "SYSTEM VARIABLES"
 
+    ''' <summary>
+    ''' Limits, timing, ports and tables of the system, set before the form's controls are made.
+    ''' </summary>
+    Private Sub InitSystemVariables()
+        ' Pools, queues and buffers
+        CurvePool = New ArrayList : ProfilePool = New ArrayList : ArrayPool = New ArrayList : ChannelsPool = New ArrayList
+        ScpiVectorTable = New ArrayList : ErrorQueue = New ArrayList : ScpiParserBuffer = New ArrayList
+        ReDim AdaptersIPaddrs(1), AdaptersIPmasks(1), AdaptersNames(1), DiscoverySendEndpoints(1)
+        ReDim NumList(255), ScpiParams(1), ScpiSuffix(15), ScpiBuffer(32767), ScpiPeek(255)
+        Scalc = New SolarCurve
+        scpi = New SCPIClass.SCPIparser
+        ScpiThreadEnable = True : ScpiParserEnable = True : HwCommThreadEnable = True
+        SimulationTraffic = False
+
+        ' Hardware cycle of 250 ms: CurveTicks cycles make one second of a profile, the tiles are
+        ' refreshed every GuiTicks cycles. Reset, relay and suspend times are counted in cycles.
+        HwCommInterval = 250 : CurveTicks = 4 : GuiTicks = 2
+        ResetOvpTimeDCS = 8 : ResetOvpTimeSG = 4
+        RelayTimeLPW = 5 : RelayTimeHPWOFF = 8 : RelayTimeHPWON = 12 : SdLeadTime = 3
+        SuspendTime = 4
+        RtProfileMaxPoints = 1000
+
+        ' Grouping rules
+        MaxSeriesGroupSize = 4
+        AllowMixedVoltages = False : AllowMixedCurrents = False
+        SeriesModeSlavesCurrentMult = 1.1
+        GroupingText = {"Independent", "Parallel", "Series"}
+
+        ' Curve, profile and array limits
+        MinVoc = 1 : MinIsc = 0.1 : MinFF = 0.5 : MaxFF = 0.9 : MinBeta = -2 : MaxBeta = 2
+        DefaultKfactor = 0.3 : DefaultForwardResistance = 0.01 : MaxForwardResistance = 1
+        MaxIrradiance = 1999 : MinTemp = -100 : MaxTemp = 100
+        MaxSpeed = 100 : MaxArrayModules = 100
+        WarningTemp = 60 : MaxEnergy = 100
+
+        ' EN 50530 dynamic MPPT test: cSi (slots 0 to 7) and thin film (8 to 15), FFU, FFI, CG,
+        ' CV, CR, vL2H, alpha, beta, scaled as CreateENcurve reads them (CG x1000, CV x100, CR
+        ' x10000, alpha and beta x100).
+        En50530_DefaultCoefs = {0.8, 0.9, 1.252, 8.419, 1.476, 0.98, 0.04, -0.4, 0.72, 0.8, 1.252, 8.419, 1.476, 0.95, 0.02, -0.2}
+        En50530_Coefs = En50530_DefaultCoefs.Clone
+        En50530_CurveName = "EN50530"
+
+        ' Channel settings: averaging and slew lists, default gains by Model (SG, DCS) and by
+        ' ModelVariant (0 to 13), minimum current for module bypass.
+        AvgValuesSG = {"1", "2", "4", "8", "16", "32", "64", "128"}
+        AvgValuesDCS = {"1", "2", "4", "8", "16", "32"}
+        AvgValuesSlew = {"0", "1", "2", "5", "10", "20", "50", "100"}
+        DefaultAvg = 2 : DefaultSlew = 0 : DefaultMinI = 0.02
+        DefaultPgain = {0.3, 0.3} : DefaultIgain = {0.05, 0.05} : DefaultDgain = {0, 0}
+        DefaultPgain3G = Enumerable.Repeat(0.25, 14).ToArray : DefaultIgain3G = Enumerable.Repeat(0.02, 14).ToArray
+        DefaultDgain3G = Enumerable.Repeat(0.0, 14).ToArray : DefaultVPgain3G = Enumerable.Repeat(0.2, 14).ToArray
+        DefaultVIgain3G = Enumerable.Repeat(0.01, 14).ToArray : DefaultVDgain3G = Enumerable.Repeat(0.0, 14).ToArray
+
+        ' Simulator units: UDP ports, discovery requests, oldest firmware per device ("Mxxx:rev")
+        PvSimUdpDataPort = 50000 : PvSimDiscoveryPort = 50001
+        DiscoveryCommand1 = Encoding.ASCII.GetBytes("PVSIM?")
+        DiscoveryCommand2 = Encoding.ASCII.GetBytes("PVSIM??")
+        DiscoveryListEndpoint = New IPEndPoint(IPAddress.Any, 0)
+        MinimumFirmware = {"M001:2.00", "M002:2.00", "M003:2.00", "M004:2.00", "M005:2.00", "M006:2.00", "M007:2.00"}
+
+        ' SCPI server: port, listening address, terminators, reply number format and the
+        ' messages of the error queue (0 no error, 1 to 12 the parser's codes, 13 to 20 DataErrors)
+        ScpiPort = 5025 : ScpiIP = IPAddress.Any
+        ScpiTerminators = {Chr(10), Chr(13), " "c, Chr(9)}
+        RF = "G6"
+        ScpiErrorMessages = {"0,""No error""", "-100,""Command error""", "-102,""Syntax error""", "-113,""Undefined header""",
+            "-114,""Header suffix out of range""", "-104,""Data type error""", "-108,""Parameter not allowed""", "-109,""Missing parameter""",
+            "-131,""Invalid suffix""", "-141,""Invalid character data""", "-151,""Invalid string data""", "-121,""Invalid character in number""",
+            "-110,""Command header error""", "-256,""File name not found""", "-257,""File name already exists""", "-222,""Data out of range""",
+            "-221,""Operation not allowed""", "-101,""Invalid character""", "-200,""Execution error""", "-224,""Invalid channel""", "-224,""Invalid group"""}
+
+        ' Data logging: parameters by column (0 is the time stamp), number format, intervals in s
+        LogParametersList = {"Time stamp", "Voltage", "Current", "Power", "Voltage ripple", "Current ripple", "MPPT efficiency", "Energy", "MPP power", "MPP voltage", "MPP current"}
+        LogParametersListShort = {"TIME", "V[V]", "I[A]", "P[W]", "Vrip[V]", "Irip[A]", "EFF[%]", "E[kWh]", "Pmpp[W]", "Vmpp[V]", "Impp[A]"}
+        DF = "F3"
+        DatalogMaxInterval = 3600
+    End Sub
 
 #End Region
 #Region "USER ENVIRONMENT VARIABLES DEFAULTS"
 
+    ''' <summary>
+    ''' Folders and files of the user's data, chart and array look, data log interval.
+    ''' </summary>
+    Private Sub InitUserEnvironmentDefaults()
+        Dim sep As String = Path.DirectorySeparatorChar
+        RootDrive = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.Personal), "BelmeRix") & sep
+        DefaultCurveDir = RootDrive & "Curves" & sep
+        DefaultProfileDir = RootDrive & "Profiles" & sep
+        DefaultSessionsDir = RootDrive & "Sessions" & sep
+        DefaultDatalogDir = RootDrive & "Datalog" & sep
+        DefaultConfigDir = RootDrive & "Config" & sep
+        DefaultConfig = "System channels.txt"
+        DefaultSettings = "System settings.txt"
+        DefaultSerial = "Serial.txt"
+        EN50530CoefsFile = "EN50530 coefficients.txt"
+
+        ChartsFontSize = 10 : ChartsTitleFontSize = 12 : MaxChartTitleLength = 20
+        CellColor = Color.LightSteelBlue : CellColorSelected = Color.Gold
+        ArrayColor = Color.Gainsboro : ArrayColorSelected = Color.LightSkyBlue
+        DatalogDefaultInterval = 1
+    End Sub
 
 #End Region
 #Region "DATASTORAGE FUNCTIONS"

@@ -2,6 +2,8 @@ Partial Class FormMain
     Inherits System.Windows.Forms.Form
 
     Public Sub New()
+        InitSystemVariables()
+        InitUserEnvironmentDefaults()
         InitializeComponent()
     End Sub
 
