@@ -75,9 +75,9 @@ Partial Public Class FormMain
         ScpiPort = 5025 : ScpiIP = IPAddress.Any
         ScpiTerminators = {Chr(10), Chr(13), " "c, Chr(9)}
         RF = "G6"
-        ScpiErrorMessages = {"0,""No error""", "-100,""Command error""", "-102,""Syntax error""", "-113,""Undefined header""",
-            "-114,""Header suffix out of range""", "-104,""Data type error""", "-108,""Parameter not allowed""", "-109,""Missing parameter""",
-            "-131,""Invalid suffix""", "-141,""Invalid character data""", "-151,""Invalid string data""", "-121,""Invalid character in number""",
+        ScpiErrorMessages = {"0,""No error""", "-113,""Undefined header""", "-114,""Header suffix out of range""", "-109,""Missing parameter""",
+            "-108,""Parameter not allowed""", "-104,""Data type error""", "-141,""Invalid character data""", "-120,""Numeric data error""",
+            "-131,""Invalid suffix""", "-150,""String data error""", "-171,""Invalid expression""", "-102,""Syntax error""",
             "-110,""Command header error""", "-256,""File name not found""", "-257,""File name already exists""", "-222,""Data out of range""",
             "-221,""Operation not allowed""", "-101,""Invalid character""", "-200,""Execution error""", "-224,""Invalid channel""", "-224,""Invalid group"""}
 
