@@ -567,9 +567,9 @@ Partial Public Class FormMain
                 Dim NewSpeed As Integer = Val(dgDynamic.Rows(e.RowIndex).Cells(4).Value)
                 If NewSpeed > MaxSpeed Then NewSpeed = MaxSpeed
                 If NewSpeed < 1 Then NewSpeed = 1
-                ' Writing the clamped value back can raise this event again. The value is then
-                ' already in range.
-                dgDynamic.Rows(e.RowIndex).Cells(4).Value = NewSpeed
+                ' Writing the clamped value back raises this event again (Mono raises it even for
+                ' an equal value), so it is written only when it differs.
+                If Not NewSpeed.Equals(dgDynamic.Rows(e.RowIndex).Cells(4).Value) Then dgDynamic.Rows(e.RowIndex).Cells(4).Value = NewSpeed
                 If .GroupMaster Then
                     For Each MemberId As Object In .GroupChannelList
                         CType(ChannelsPool(CType(MemberId, Integer)), BelmeRixLink).Speed = NewSpeed
