@@ -410,6 +410,10 @@ Partial Public Class FormMain
             OnlineStatus = False
             Me.BeginInvoke(oUpdateStatusLine)
             iAccept = ScpiListener.Server.BeginAccept(oAccept, Nothing)
+        Else
+            ' The peek saw data the parser thread has still to read: look again once it has.
+            Threading.Thread.Sleep(20)
+            iScpiReceive = ScpiSocket.BeginReceive(ScpiPeek, 0, 255, SocketFlags.Peek, oScpiReceive, Nothing)
         End If
     End Sub
 
@@ -418,7 +422,7 @@ Partial Public Class FormMain
         ScpiSocket.ReceiveBufferSize = 32768
         OnlineStatus = True
         Me.BeginInvoke(oUpdateStatusLine)
-        iScpiReceive = ScpiSocket.BeginReceive(ScpiPeek, 0, 255, SocketFlags.OutOfBand, oScpiReceive, Nothing)
+        iScpiReceive = ScpiSocket.BeginReceive(ScpiPeek, 0, 255, SocketFlags.Peek, oScpiReceive, Nothing)
     End Sub
 
     Public Sub UpdateStatusLine()
