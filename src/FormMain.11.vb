@@ -302,7 +302,7 @@ Partial Public Class FormMain
                     dg.Rows.Add(rawdata(0), rawdata(P1inx), rawdata(P2inx), rawdata(P3inx), rawdata(P4inx), rawdata(P5inx), rawdata(P6inx))
                     numLines += 1
                 Catch ex As FileIO.MalformedLineException 'FileIO object will handle any delimiter or format error
-                    MsgBox("Line " & ex.Message & "is not valid and will be skipped.")
+                    MsgBox("Line " & ex.LineNumber & " is not valid and will be skipped.")
                 End Try
             End While
         End Using
