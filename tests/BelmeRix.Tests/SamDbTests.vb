@@ -16,7 +16,7 @@ Public Class SamDbTests
 
     ' The library form as the menus show it (a closed form is made anew), holding the given file.
     Private Shared Function Library(ByVal file As String, ByVal kind As Integer) As FormLoadSamDb
-        Dim f = My.MyProject.Forms.FormLoadSamDb
+        Dim f = BelmeRix.My.MyProject.Forms.FormLoadSamDb
         f.LoadLibrary(Path.Combine(Data, file), kind)
         Return f
     End Function
@@ -36,14 +36,14 @@ Public Class SamDbTests
                       Assert.Equal(text, Entries(Library(libs(kind) & ".csv", kind)))
                   Next
                   ' CEC inverters: Paco, Pdco, Vdco, Vdcmax, Mppt_low, Mppt_high
-                  Assert.Equal("Test Inverters: TI-3000 [240V]|3000|3125|250|290|150|270", Entries(My.MyProject.Forms.FormLoadSamDb)(1))
+                  Assert.Equal("Test Inverters: TI-3000 [240V]|3000|3125|250|290|150|270", Entries(BelmeRix.My.MyProject.Forms.FormLoadSamDb)(1))
               End Sub)
     End Sub
 
     <Fact>
     Public Sub TextLibraryWithMalformedLineIsRefused()
         P.Run(Sub()
-                  Dim f = My.MyProject.Forms.FormLoadSamDb
+                  Dim f = BelmeRix.My.MyProject.Forms.FormLoadSamDb
                   Assert.Equal(0, f.LoadLibrary(Path.Combine(Data, "sandia-modules-malformed.txt"), 0))
                   Assert.Equal(0, f.dgSamDb.Rows.Count)
               End Sub)
@@ -75,9 +75,9 @@ Public Class SamDbTests
     <Fact>
     Public Sub InverterSetupSetsOvpAndRunsItsCurveOnTwoChannels()
         P.Run(Sub()
-                  Dim setup = My.MyProject.Forms.FormInverterSetup
+                  Dim setup = BelmeRix.My.MyProject.Forms.FormInverterSetup
                   Dim seen As String = Nothing
-                  Dim closeSettings As EventHandler = Sub() My.MyProject.Forms.FormSettings.Close()
+                  Dim closeSettings As EventHandler = Sub() BelmeRix.My.MyProject.Forms.FormSettings.Close()
                   Dim work As EventHandler = Sub()
                                                  seen = setup.lbName.Text & "|" & setup.lbSetOvp.Text & "|" & setup.NomPower & "|" & setup.NomVolts
                                                  CType(setup.fpLogChannels.Controls(0), CheckBox).Checked = True
@@ -87,11 +87,11 @@ Public Class SamDbTests
                                                  setup.btExecuteCurve.PerformClick()
                                                  setup.Close()
                                              End Sub
-                  AddHandler My.MyProject.Forms.FormSettings.Shown, closeSettings
+                  AddHandler BelmeRix.My.MyProject.Forms.FormSettings.Shown, closeSettings
                   AddHandler setup.Shown, work
                   Library("cec-inverters.csv", 2).ImportEntry(0)
                   RemoveHandler setup.Shown, work
-                  RemoveHandler My.MyProject.Forms.FormSettings.Shown, closeSettings
+                  RemoveHandler BelmeRix.My.MyProject.Forms.FormSettings.Shown, closeSettings
                   Assert.Equal("Test Inverters: TI-1500 [240V]|280.00 V|1562.5|200", seen)
                   For ch = 0 To 1
                       Dim link As BelmeRixLink = P.Main.ChannelsPool(ch)
