@@ -54,6 +54,15 @@ Public Class FormLoadSamDb
         Return n
     End Function
 
+    ' The dialog is hidden, not disposed, on closing: it is emptied so that the next menu, which
+    ' may ask for another kind of library, starts without the entries of this one.
+    Private Sub FormLoadSamDb_FormClosed(sender As Object, e As FormClosedEventArgs) Handles Me.FormClosed
+        dgSamDb.Rows.Clear()
+        For i = 1 To 6
+            dgSamDb.Columns(i).HeaderText = ""
+        Next
+    End Sub
+
     Private Sub dgSamDb_CellDoubleClick(sender As Object, e As DataGridViewCellEventArgs) Handles dgSamDb.CellDoubleClick
         If e.RowIndex < 0 Then Exit Sub
         ImportEntry(e.RowIndex)
