@@ -84,9 +84,9 @@ Public Class Unit
         Dim b() As Byte = Ip.GetAddressBytes()
         Mac = New Byte() {2, 0, b(0), b(1), b(2), b(3)}
         Dim voc As Double = Val(f(3)), isc As Double = Val(f(4))
-        ' 16-bit converters spanning 120 % of the ratings, with small offsets.
-        SetF(0, -voc / 1000) : SetF(1, voc * 1.2 / 65536)
-        SetF(2, -isc / 1000) : SetF(3, isc * 1.2 / 65536)
+        ' 16-bit converters spanning 120 % of the ratings; the DACs with an offset.
+        SetF(0, 0) : SetF(1, voc * 1.2 / 65536)
+        SetF(2, 0) : SetF(3, isc * 1.2 / 65536)
         SetF(4, 100) : SetF(5, 65536 / (voc * 1.2))
         SetF(6, 100) : SetF(7, 65536 / (isc * 1.2))
         SetF(8, 100) : SetF(9, 65536 / (voc * 1.2))
