@@ -68,8 +68,8 @@ Public Class HardwareTests
         P.Run(Sub()
                   Assert.Equal(0, hw.LoadSystemConfig())
                   Dim units = hw.ChannelsPool.Cast(Of BelmeRixLink)
-                  Assert.Equal({BelmeRixLink.Models.ETS, BelmeRixLink.Models.ETS_LIN, BelmeRixLink.Models.HPW}, units.Select(Function(u) CType(u.Model, BelmeRixLink.Models)))
-                  Assert.Equal({600.0F, 80.0F, 1000.0F}, units.Select(Function(u) u.MaxVoc))
+                  Assert.Equal(New BelmeRixLink.Models() {BelmeRixLink.Models.ETS, BelmeRixLink.Models.ETS_LIN, BelmeRixLink.Models.HPW}, units.Select(Function(u) CType(u.Model, BelmeRixLink.Models)).ToArray)
+                  Assert.Equal(New Single() {600, 80, 1000}, units.Select(Function(u) u.MaxVoc).ToArray)
                   Assert.Equal(4, hw.ChannelsPanel.Controls.Count)
                   Assert.IsType(Of TileControl_HPW)(hw.ChannelsPanel.Controls(3))
               End Sub)
@@ -85,6 +85,7 @@ Public Class HardwareTests
     Public Sub ConfigurationIdNamesTheTableAndSettingsFiles()
         P.Run(Sub()
                   Dim sel As New FormSystemConfigSelection
+                  sel.Show()
                   sel.tbConfigID.Text = "lab 2"
                   sel.btOK.PerformClick()
                   Assert.Equal("Simulated system channels lab 2.txt", P.Main.DefaultConfig)
@@ -92,6 +93,7 @@ Public Class HardwareTests
                   sel.tbConfigID.Text = ""
                   sel.btOK.PerformClick()
                   Assert.Equal("Simulated system channels.txt", P.Main.DefaultConfig)
+                  sel.Close()
               End Sub)
     End Sub
 
