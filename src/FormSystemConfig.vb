@@ -173,14 +173,14 @@ Public Class FormSystemConfig
             ' ChannelNumber only advances for new addresses, which numbers channels in discovery
             ' order.
             If row.Cells("IP_ADDR").Value = IPaddr Then
-                My.Computer.Audio.Play("Resources\ChannelRepeat.wav")
+                My.Computer.Audio.Play(Path.Combine("Resources", "ChannelRepeat.wav"))
                 Exit Sub
             End If
         Next
 
 
         ' new channel found
-        My.Computer.Audio.Play("Resources\ChannelFound.wav")
+        My.Computer.Audio.Play(Path.Combine("Resources", "ChannelFound.wav"))
         Thread.Sleep(500)
 
 
