@@ -78,7 +78,7 @@ Partial Class FormSettings
         Me.dgSettings.MultiSelect = False
         Me.dgSettings.Name = "dgSettings"
         Me.dgSettings.RowHeadersVisible = False
-        Me.dgSettings.Size = New System.Drawing.Size(1183, 300)
+        Me.dgSettings.Size = New System.Drawing.Size(1213, 300)
         Me.dgSettings.TabIndex = 0
         '
         'Channel
@@ -170,7 +170,7 @@ Partial Class FormSettings
         DataGridViewCellStyle8.Format = "N2"
         DataGridViewCellStyle8.NullValue = Nothing
         Me.MaxVoc.DefaultCellStyle = DataGridViewCellStyle8
-        Me.MaxVoc.HeaderText = "Max Voc [V]"
+        Me.MaxVoc.HeaderText = "Max Voc"
         Me.MaxVoc.Name = "MaxVoc"
         Me.MaxVoc.ReadOnly = True
         Me.MaxVoc.Resizable = System.Windows.Forms.DataGridViewTriState.[False]
@@ -182,7 +182,7 @@ Partial Class FormSettings
         DataGridViewCellStyle9.Format = "N2"
         DataGridViewCellStyle9.NullValue = Nothing
         Me.MaxIsc.DefaultCellStyle = DataGridViewCellStyle9
-        Me.MaxIsc.HeaderText = "Max Isc [A]"
+        Me.MaxIsc.HeaderText = "Max Isc"
         Me.MaxIsc.Name = "MaxIsc"
         Me.MaxIsc.ReadOnly = True
         Me.MaxIsc.Resizable = System.Windows.Forms.DataGridViewTriState.[False]
@@ -205,7 +205,7 @@ Partial Class FormSettings
         DataGridViewCellStyle11.Format = "N2"
         DataGridViewCellStyle11.NullValue = Nothing
         Me.MaxOvp.DefaultCellStyle = DataGridViewCellStyle11
-        Me.MaxOvp.HeaderText = "Max OVP [V]"
+        Me.MaxOvp.HeaderText = "Max OVP"
         Me.MaxOvp.Name = "MaxOvp"
         Me.MaxOvp.ReadOnly = True
         Me.MaxOvp.Resizable = System.Windows.Forms.DataGridViewTriState.[False]
@@ -228,7 +228,7 @@ Partial Class FormSettings
         DataGridViewCellStyle13.Format = "N2"
         DataGridViewCellStyle13.NullValue = Nothing
         Me.MaxOip.DefaultCellStyle = DataGridViewCellStyle13
-        Me.MaxOip.HeaderText = "Max OIP [A]"
+        Me.MaxOip.HeaderText = "Max OIP"
         Me.MaxOip.Name = "MaxOip"
         Me.MaxOip.ReadOnly = True
         Me.MaxOip.Resizable = System.Windows.Forms.DataGridViewTriState.[False]
@@ -241,30 +241,30 @@ Partial Class FormSettings
         Me.PSmode.Name = "PSmode"
         Me.PSmode.Resizable = System.Windows.Forms.DataGridViewTriState.[False]
         Me.PSmode.SortMode = System.Windows.Forms.DataGridViewColumnSortMode.NotSortable
-        Me.PSmode.Width = 50
+        Me.PSmode.Width = 60
         '
         'DisSlope
         '
-        Me.DisSlope.HeaderText = "Dis. slope"
+        Me.DisSlope.HeaderText = "Dis slope"
         Me.DisSlope.Name = "DisSlope"
         Me.DisSlope.Resizable = System.Windows.Forms.DataGridViewTriState.[False]
         Me.DisSlope.SortMode = System.Windows.Forms.DataGridViewColumnSortMode.NotSortable
-        Me.DisSlope.Width = 50
+        Me.DisSlope.Width = 60
         '
         'ILenable
         '
-        Me.ILenable.HeaderText = "I/L enable"
+        Me.ILenable.HeaderText = "I/L on"
         Me.ILenable.Name = "ILenable"
         Me.ILenable.Resizable = System.Windows.Forms.DataGridViewTriState.[False]
         Me.ILenable.SortMode = System.Windows.Forms.DataGridViewColumnSortMode.NotSortable
-        Me.ILenable.Width = 50
+        Me.ILenable.Width = 60
         '
         'ILenergy
         '
         DataGridViewCellStyle14.Format = "N2"
         DataGridViewCellStyle14.NullValue = Nothing
         Me.ILenergy.DefaultCellStyle = DataGridViewCellStyle14
-        Me.ILenergy.HeaderText = "I/L energy [Wh/m²]"
+        Me.ILenergy.HeaderText = "I/L Wh/m²"
         Me.ILenergy.Name = "ILenergy"
         Me.ILenergy.Resizable = System.Windows.Forms.DataGridViewTriState.[False]
         Me.ILenergy.SortMode = System.Windows.Forms.DataGridViewColumnSortMode.NotSortable
@@ -293,7 +293,7 @@ Partial Class FormSettings
         'btSTORE
         '
         Me.btSTORE.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.btSTORE.Location = New System.Drawing.Point(1093, 308)
+        Me.btSTORE.Location = New System.Drawing.Point(1123, 308)
         Me.btSTORE.Name = "btSTORE"
         Me.btSTORE.Size = New System.Drawing.Size(80, 26)
         Me.btSTORE.TabIndex = 1
@@ -304,7 +304,7 @@ Partial Class FormSettings
         '
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
-        Me.ClientSize = New System.Drawing.Size(1183, 342)
+        Me.ClientSize = New System.Drawing.Size(1213, 342)
         Me.Controls.Add(Me.btSTORE)
         Me.Controls.Add(Me.dgSettings)
         Me.MaximizeBox = False
