@@ -1,35 +1,48 @@
-Imports ZedGraph
+Imports System.Threading
 
+<Collection("Program")>
 Public Class ScopeTests
+    Private ReadOnly P As DemoProgram
+
+    Public Sub New(ByVal program As DemoProgram)
+        P = program
+    End Sub
+
     ''' <summary>
-    ''' As FormMain does: InitScope at the start, then each tick WriteWaveform with the channel's
-    ''' samples and meanv back as the trigger level. Horizontal scale x3 puts sample k at 3k.
+    ''' The scope window shown over the running demo program: each GUI tick hands it the selected
+    ''' channel's samples, the time axis follows lbHor (x3 puts sample k at 3k), the channel gets
+    ''' ScopeSampling 3 and meanv as its trigger. Closing a shown scope only hides it.
     ''' </summary>
     <Fact>
-    Public Sub WaveformDrawsTracesOnScaledTimeAxisAndMeanIsTrigger()
-        Dim scope As New BelmeRix.FormScope
-        Dim graph = scope.Controls.OfType(Of ZedGraphControl)().Single()
-        Dim hor = scope.Controls.OfType(Of ListBox)().Single()
-        scope.InitScope(graph.GraphPane)
-        Assert.Equal(0, hor.SelectedIndex)
-        hor.SelectedIndex = 2
-
-        Dim v(BelmeRix.BelmeRixLink.ScopeSamples - 1) As Double
-        Dim i(BelmeRix.BelmeRixLink.ScopeSamples - 1) As Double
-        For k = 0 To v.Length - 1
-            v(k) = 10 + (k Mod 2) * 4
-            i(k) = k / 100
-        Next
-        scope.WriteWaveform(v, i, 12)
-
-        Dim vt = graph.GraphPane.CurveList("V")
-        Dim it = graph.GraphPane.CurveList("I")
-        Assert.Equal(200, vt.Points.Count)
-        Assert.Equal(3 * 199, vt.Points(199).X)
-        Assert.Equal(14, vt.Points(199).Y)
-        Assert.Equal(1.99, it.Points(199).Y, 9)
-        Assert.True(it.IsY2Axis)
-        Assert.Equal(600, graph.GraphPane.XAxis.Scale.Max)
-        Assert.Equal(12, scope.meanv)
+    Public Sub ScopeDrawsTheChannelSamplesAndSendsTheMeanBack()
+        Dim scope As BelmeRix.FormScope = Nothing
+        Dim link As BelmeRix.BelmeRixLink = Nothing
+        P.Run(Sub()
+                  scope = BelmeRix.My.MyProject.Forms.FormScope
+                  link = P.Main.ChannelsPool(P.Main.CurrentChannel - 1)
+                  For k = 0 To BelmeRix.BelmeRixLink.ScopeSamples - 1
+                      link.ScopeV(k) = 10 + (k Mod 2) * 4
+                      link.ScopeI(k) = k / 100
+                  Next
+                  Assert.Equal(0, scope.lbHor.SelectedIndex)
+                  scope.lbHor.SelectedIndex = 2
+                  scope.Show()
+              End Sub)
+        Thread.Sleep(2000)
+        P.Run(Sub()
+                  Dim v = scope.zdGraph.GraphPane.CurveList("V")
+                  Dim i = scope.zdGraph.GraphPane.CurveList("I")
+                  Assert.Equal(200, v.Points.Count)
+                  Assert.Equal(3 * 199, v.Points(199).X)
+                  Assert.Equal(14, v.Points(199).Y)
+                  Assert.Equal(1.99, i.Points(199).Y, 9)
+                  Assert.Equal(600, scope.zdGraph.GraphPane.XAxis.Scale.Max)
+                  Assert.Equal(3, link.ScopeSampling)
+                  Assert.Equal(12, scope.meanv)
+                  Assert.Equal(12, link.ScopeTrigger)
+                  scope.Close()
+                  Assert.False(scope.Visible)
+                  Assert.False(scope.IsDisposed)
+              End Sub)
     End Sub
 End Class
