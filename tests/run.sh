@@ -1,10 +1,12 @@
 #!/usr/bin/env bash
 # Builds the program and the tests, then runs the tests under Mono and Xvfb inside a network
-# namespace of their own: loopback plus a veth pair (10.99.0.1/24, 10.99.0.2/24) for hardware mode.
+# namespace of their own, with a fresh HOME: loopback plus a veth pair (10.99.0.1/24, 10.99.0.2/24) for hardware mode.
 set -euo pipefail
 cd "$(dirname "$0")/.."
 dotnet build -nologo -v q tests/BelmeRix.Tests/BelmeRix.Tests.vbproj
 runner=$(ls -d ~/.nuget/packages/xunit.runner.console/2.9.3/tools/net48)/xunit.console.exe
+# The program keeps its data folders under HOME: the tests get a fresh one.
+export HOME=$(mktemp -d)
 exec unshare -n bash -c '
   ip link set lo up
   ip link add eth0 type veth peer name eth1

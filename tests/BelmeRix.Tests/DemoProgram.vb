@@ -3,18 +3,15 @@ Imports System.Threading
 ''' <summary>
 ''' Starts the program once, as a user does in demo mode: Shift+Ctrl held on the X server while
 ''' FormMain loads, on a thread of its own that runs the message loop. Tests reach the running
-''' form through Run, which executes on that thread. The data folders live in a fresh HOME.
+''' form through Run, which executes on that thread. tests/run.sh gives it a fresh HOME.
 ''' </summary>
 Public Class DemoProgram
     Implements IDisposable
 
-    Public Shared ReadOnly Home As String = Path.Combine(Path.GetTempPath(), "brx-tests-" & Process.GetCurrentProcess().Id)
     Public ReadOnly Main As BelmeRix.FormMain
     Private ReadOnly UiThread As Thread
 
     Public Sub New()
-        Environment.SetEnvironmentVariable("HOME", Home)
-        Directory.CreateDirectory(Home)
         Dim loaded As New ManualResetEvent(False)
         Dim form As BelmeRix.FormMain = Nothing
         ' xdotool holds keys only while it runs: it is ended once the form is shown.

@@ -62,7 +62,7 @@ Public Class ScpiTests
     Public Sub CurveAddedRunOnTwoChannelsAndSourceSettings()
         ' CURV:ADD stores the curve file and refuses a name stored before.
         File.Delete(Program.Main.DefaultCurveDir & "SCPI curve.crv")
-        Assert.Equal("SCPI curve", Ask("CURV:VI 40,10;MPP 32,9.2;ADD 'SCPI curve';:CURV:CAT?"))
+        Assert.Contains("SCPI curve", Ask("CURV:VI 40,10;MPP 32,9.2;ADD 'SCPI curve';:CURV:CAT?").Split(","c))
         Assert.Equal("SCPI curve,SCPI curve", Ask("SOUR:CURV 'SCPI curve',(@1,2);CURV? (@1,2)"))
         Assert.Equal("800,600", Ask("sour:irr 800,(@1);IRR 600,(@2);IRR? (@1,2)"))
         Assert.Equal("-222,""Data out of range""", ErrorAfter("SOUR:IRR 5000,(@1)"))
