@@ -398,10 +398,10 @@ Partial Public Class FormMain
     End Sub
 
 
-    Public Sub ScpiReceive()
+    Public Sub ScpiReceive(ByVal ar As IAsyncResult)
         Dim rxBytes As Integer = 0
         Try
-            rxBytes = ScpiSocket.EndReceive(iScpiReceive)
+            rxBytes = ScpiSocket.EndReceive(ar)
         Catch err As Exception
 
         End Try
@@ -417,8 +417,10 @@ Partial Public Class FormMain
         End If
     End Sub
 
-    Public Sub ScpiAccept()
-        ScpiSocket = ScpiListener.Server.EndAccept(iAccept)
+    Public Sub ScpiAccept(ByVal ar As IAsyncResult)
+        ' The callback can run before BeginAccept has returned its result to iAccept: End takes
+        ' the result it is handed.
+        ScpiSocket = ScpiListener.Server.EndAccept(ar)
         ScpiSocket.ReceiveBufferSize = 32768
         OnlineStatus = True
         Me.BeginInvoke(oUpdateStatusLine)
