@@ -242,38 +242,48 @@ Partial Public Class FormMain
         FormSettings.ShowDialog()
     End Sub
 
+    ' Mono keeps sending the source grid's mouse moves while a drag runs, and each would start
+    ' another drag inside it: only one is started at a time.
+    Private DragInProgress As Boolean
+
     Private Sub dgCurves_CellMouseLeave(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles dgCurves.CellMouseLeave
         ' Element 0 tells the drop target which grid the drag came from: 1 for curves, 2 for
         ' profiles, 3 for arrays. Element 1 carries the first-column value of the current row. Any
         ' drop handler must read the same layout.
         Dim objectData(1) As Int32
 
-        If Not dgCurves.CurrentRow Is Nothing Then
+        If Not dgCurves.CurrentRow Is Nothing And Not DragInProgress Then
+            DragInProgress = True
             objectData(1) = dgCurves.CurrentRow.Cells(0).Value
             objectData(0) = 1    ' Marker to denote which class member is being used.
             ' The drag starts when the pointer leaves a cell, not on a button press. DoDragDrop
             ' does not return until the drag ends.
             Me.DoDragDrop(objectData, DragDropEffects.Copy)
+            DragInProgress = False
         End If
     End Sub
 
     Private Sub dgProfiles_CellMouseLeave(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles dgProfiles.CellMouseLeave
         Dim objectData(1) As Int32
 
-        If Not dgProfiles.CurrentRow Is Nothing Then
+        If Not dgProfiles.CurrentRow Is Nothing And Not DragInProgress Then
+            DragInProgress = True
             objectData(1) = dgProfiles.CurrentRow.Cells(0).Value
             objectData(0) = 2
             Me.DoDragDrop(objectData, DragDropEffects.Copy)
+            DragInProgress = False
         End If
     End Sub
 
     Private Sub dgArrays_CellMouseLeave(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles dgArrays.CellMouseLeave
         Dim objectData(1) As Int32
 
-        If Not dgArrays.CurrentRow Is Nothing Then
+        If Not dgArrays.CurrentRow Is Nothing And Not DragInProgress Then
+            DragInProgress = True
             objectData(1) = dgArrays.CurrentRow.Cells(0).Value
             objectData(0) = 3
             Me.DoDragDrop(objectData, DragDropEffects.Copy)
+            DragInProgress = False
         End If
 
     End Sub
