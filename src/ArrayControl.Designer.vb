@@ -45,7 +45,8 @@ Partial Class ArrayControl
         Me.lbArrayName.Location = New System.Drawing.Point(2, 2)
         Me.lbArrayName.Margin = New System.Windows.Forms.Padding(3)
         Me.lbArrayName.Name = "lbArrayName"
-        Me.lbArrayName.Size = New System.Drawing.Size(48, 16)
+        ' Mono draws no label text taller than its label: 17 px holds the inherited 9.75 pt line.
+        Me.lbArrayName.Size = New System.Drawing.Size(48, 17)
         Me.lbArrayName.TabIndex = 1
         Me.lbArrayName.Text = "name"
         Me.lbArrayName.TextAlign = System.Drawing.ContentAlignment.MiddleLeft

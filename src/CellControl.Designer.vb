@@ -35,7 +35,7 @@ Partial Class CellControl
         Me.lbC.Location = New System.Drawing.Point(0, 29)
         Me.lbC.Margin = New System.Windows.Forms.Padding(0)
         Me.lbC.Name = "lbC"
-        Me.lbC.Size = New System.Drawing.Size(32, 13)
+        Me.lbC.Size = New System.Drawing.Size(32, 14)
         Me.lbC.TabIndex = 0
         Me.lbC.Text = "C123"
         Me.lbC.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
@@ -47,7 +47,7 @@ Partial Class CellControl
         Me.lbP.Location = New System.Drawing.Point(0, 42)
         Me.lbP.Margin = New System.Windows.Forms.Padding(0)
         Me.lbP.Name = "lbP"
-        Me.lbP.Size = New System.Drawing.Size(32, 13)
+        Me.lbP.Size = New System.Drawing.Size(32, 14)
         Me.lbP.TabIndex = 0
         Me.lbP.Text = "P123"
         Me.lbP.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
@@ -59,7 +59,7 @@ Partial Class CellControl
         Me.lbN.Location = New System.Drawing.Point(0, 3)
         Me.lbN.Margin = New System.Windows.Forms.Padding(0)
         Me.lbN.Name = "lbN"
-        Me.lbN.Size = New System.Drawing.Size(25, 13)
+        Me.lbN.Size = New System.Drawing.Size(25, 14)
         Me.lbN.TabIndex = 0
         Me.lbN.Text = "999"
         Me.lbN.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
@@ -71,7 +71,7 @@ Partial Class CellControl
         Me.lbS.Location = New System.Drawing.Point(0, 16)
         Me.lbS.Margin = New System.Windows.Forms.Padding(0)
         Me.lbS.Name = "lbS"
-        Me.lbS.Size = New System.Drawing.Size(29, 13)
+        Me.lbS.Size = New System.Drawing.Size(29, 14)
         Me.lbS.TabIndex = 0
         Me.lbS.Text = "S99"
         Me.lbS.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
@@ -80,6 +80,8 @@ Partial Class CellControl
         '
         Me.AllowDrop = True
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.None
+        ' Mono draws no label text taller than its label: the labels hold one 8.25 pt line.
+        Me.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.BackColor = System.Drawing.Color.FromArgb(CType(CType(150, Byte), Integer), CType(CType(220, Byte), Integer), CType(CType(220, Byte), Integer))
         Me.Controls.Add(Me.lbS)
         Me.Controls.Add(Me.lbN)
