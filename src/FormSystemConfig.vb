@@ -356,7 +356,10 @@ Public Class FormSystemConfig
         Dim silent As Integer = MsgBox("The new system configuration table was stored successfully." & vbCrLf & _
                                 "The application will now terminate and will need to be manually restarted.", MsgBoxStyle.Information, "Store configuration table")
         ' Closing the main form ends the application.
-        FormMain.Close()
+        ' Mono ignores Close on the main form while this dialog keeps it disabled: it is closed
+        ' once the dialog has.
+        Me.Close()
+        FormMain.BeginInvoke(New MethodInvoker(AddressOf FormMain.Close))
 
     End Sub
 

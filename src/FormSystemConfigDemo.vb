@@ -184,7 +184,10 @@ Public Class FormSystemConfigDemo
         mySettingsFile.Close()
 
         MsgBox("The new system configuration table was stored successfully." & Chr(13) & Chr(10) & "The application will now terminate and will need to be manually restarted.", MsgBoxStyle.Information, "Store configuration table")
-        FormMain.Close()
+        ' Mono ignores Close on the main form while this dialog keeps it disabled: it is closed
+        ' once the dialog has.
+        Me.Close()
+        FormMain.BeginInvoke(New MethodInvoker(AddressOf FormMain.Close))
 
 
     End Sub
