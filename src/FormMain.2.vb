@@ -75,9 +75,9 @@ Partial Public Class FormMain
         ScpiPort = 5025 : ScpiIP = IPAddress.Any
         ScpiTerminators = {Chr(10), Chr(13), " "c, Chr(9)}
         RF = "G6"
-        ScpiErrorMessages = {"0,""No error""", "-100,""Command error""", "-102,""Syntax error""", "-113,""Undefined header""",
-            "-114,""Header suffix out of range""", "-104,""Data type error""", "-108,""Parameter not allowed""", "-109,""Missing parameter""",
-            "-131,""Invalid suffix""", "-141,""Invalid character data""", "-151,""Invalid string data""", "-121,""Invalid character in number""",
+        ScpiErrorMessages = {"0,""No error""", "-113,""Undefined header""", "-114,""Header suffix out of range""", "-109,""Missing parameter""",
+            "-108,""Parameter not allowed""", "-104,""Data type error""", "-141,""Invalid character data""", "-120,""Numeric data error""",
+            "-131,""Invalid suffix""", "-150,""String data error""", "-171,""Invalid expression""", "-102,""Syntax error""",
             "-110,""Command header error""", "-256,""File name not found""", "-257,""File name already exists""", "-222,""Data out of range""",
             "-221,""Operation not allowed""", "-101,""Invalid character""", "-200,""Execution error""", "-224,""Invalid channel""", "-224,""Invalid group"""}
 
@@ -398,10 +398,10 @@ Partial Public Class FormMain
     End Sub
 
 
-    Public Sub ScpiReceive()
+    Public Sub ScpiReceive(ByVal ar As IAsyncResult)
         Dim rxBytes As Integer = 0
         Try
-            rxBytes = ScpiSocket.EndReceive(iScpiReceive)
+            rxBytes = ScpiSocket.EndReceive(ar)
         Catch err As Exception
 
         End Try
@@ -410,15 +410,21 @@ Partial Public Class FormMain
             OnlineStatus = False
             Me.BeginInvoke(oUpdateStatusLine)
             iAccept = ScpiListener.Server.BeginAccept(oAccept, Nothing)
+        Else
+            ' The peek saw data the parser thread has still to read: look again once it has.
+            Threading.Thread.Sleep(20)
+            iScpiReceive = ScpiSocket.BeginReceive(ScpiPeek, 0, 255, SocketFlags.Peek, oScpiReceive, Nothing)
         End If
     End Sub
 
-    Public Sub ScpiAccept()
-        ScpiSocket = ScpiListener.Server.EndAccept(iAccept)
+    Public Sub ScpiAccept(ByVal ar As IAsyncResult)
+        ' The callback can run before BeginAccept has returned its result to iAccept: End takes
+        ' the result it is handed.
+        ScpiSocket = ScpiListener.Server.EndAccept(ar)
         ScpiSocket.ReceiveBufferSize = 32768
         OnlineStatus = True
         Me.BeginInvoke(oUpdateStatusLine)
-        iScpiReceive = ScpiSocket.BeginReceive(ScpiPeek, 0, 255, SocketFlags.OutOfBand, oScpiReceive, Nothing)
+        iScpiReceive = ScpiSocket.BeginReceive(ScpiPeek, 0, 255, SocketFlags.Peek, oScpiReceive, Nothing)
     End Sub
 
     Public Sub UpdateStatusLine()
