@@ -67,6 +67,7 @@ Public Class FormInverterSetup
             For i = 0 To .Controls.Count - 1
                 If CType(.Controls(i), CheckBox).Checked Then
                     FormMain.SetGroupOvp(i, Me.SetOVP)
+                    FormSettings.dgSettings.Rows(i).Cells("OVP").Value = Me.SetOVP
                     FormMain.InverterNames(i) = Me.lbName.Text
                 End If
             Next

@@ -474,6 +474,7 @@ Partial Public Class FormMain
                 ' Populate Slew Filter combo menu to allow updates
                 Combo = FormSettings.dgSettings.Rows(i).Cells("SlewRate")
                 Combo.MaxDropDownItems = AvgValuesSlew.Length
+                Combo.Items.AddRange(AvgValuesSlew)
 
             Next
             ' Also returned when the file existed but was rejected.

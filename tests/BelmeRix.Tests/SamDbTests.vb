@@ -77,25 +77,24 @@ Public Class SamDbTests
         P.Run(Sub()
                   Dim setup = BelmeRix.My.MyProject.Forms.FormInverterSetup
                   Dim seen As String = Nothing
-                  Dim closeSettings As EventHandler = Sub() BelmeRix.My.MyProject.Forms.FormSettings.Close()
-                  Dim work As EventHandler = Sub()
-                                                 seen = setup.lbName.Text & "|" & setup.lbSetOvp.Text & "|" & setup.NomPower & "|" & setup.NomVolts
-                                                 CType(setup.fpLogChannels.Controls(0), CheckBox).Checked = True
-                                                 CType(setup.fpLogChannels.Controls(1), CheckBox).Checked = True
-                                                 setup.btSetOvp.PerformClick()
-                                                 setup.btCreateCurve.PerformClick()
-                                                 setup.btExecuteCurve.PerformClick()
-                                                 setup.Close()
-                                             End Sub
-                  AddHandler BelmeRix.My.MyProject.Forms.FormSettings.Shown, closeSettings
-                  AddHandler setup.Shown, work
+                  ' Posted now, run by the setup dialog's modal loop once it shows; Set OVP then shows
+                  ' the settings dialog, closed the same way.
+                  P.Main.BeginInvoke(Sub()
+                                         seen = setup.lbName.Text & "|" & setup.lbSetOvp.Text & "|" & setup.NomPower & "|" & setup.NomVolts
+                                         CType(setup.fpLogChannels.Controls(0), CheckBox).Checked = True
+                                         CType(setup.fpLogChannels.Controls(1), CheckBox).Checked = True
+                                         P.Main.BeginInvoke(Sub() BelmeRix.My.MyProject.Forms.FormSettings.Close())
+                                         setup.btSetOvp.PerformClick()
+                                         setup.btCreateCurve.PerformClick()
+                                         setup.btExecuteCurve.PerformClick()
+                                         setup.Close()
+                                     End Sub)
                   Library("cec-inverters.csv", 2).ImportEntry(0)
-                  RemoveHandler setup.Shown, work
-                  RemoveHandler BelmeRix.My.MyProject.Forms.FormSettings.Shown, closeSettings
                   Assert.Equal("Test Inverters: TI-1500 [240V]|280.00 V|1562.5|200", seen)
                   For ch = 0 To 1
                       Dim link As BelmeRixLink = P.Main.ChannelsPool(ch)
                       Assert.Equal(280.0F, link.SetOvervoltage)
+                      Assert.Equal(280.0, CDbl(BelmeRix.My.MyProject.Forms.FormSettings.dgSettings.Rows(ch).Cells("OVP").Value))
                       Assert.Equal("Test Inverters: TI-1500 [240V]", link.CurveName)
                       ' Form factor 0.8: Voc = Vdco / sqrt(0.8)
                       Assert.Equal(200 / Math.Sqrt(0.8), link.Vcurve(0), 4)
