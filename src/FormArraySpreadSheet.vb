@@ -110,7 +110,9 @@ Public Class FormArraySpreadSheet
             Return False
         Else
             cell.ErrorText = Nothing
-            cell.Value = entry
+            ' Writing the value back raises CellValueChanged again (Mono raises it even for an
+            ' equal value), so it is written only when it differs.
+            If Not entry.Equals(cell.Value) Then cell.Value = entry
             Return True
         End If
     End Function
