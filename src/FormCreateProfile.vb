@@ -150,15 +150,22 @@ Public Class FormCreateProfile
         End Select
     End Sub
 
+    ' Mono raises CellValueChanged again for every value ValidateEntry writes back, even an equal
+    ' one, which never ends; and it commits a cell of the new row before the row is added, while
+    ' that cell still reads empty. Both are skipped: a rewritten value is already valid, and a
+    ' value typed into the new row goes unchecked.
+    Dim Validating As Boolean
+
     Private Sub dgOutputs_CellValueChanged(sender As Object, e As DataGridViewCellEventArgs) Handles dgCreateProfile.CellValueChanged
-        If Visible Then
+        If Visible And Not Validating And e.RowIndex <> dgCreateProfile.NewRowIndex Then
+            Validating = True
             With dgCreateProfile
-                ' Validates the current cell, which is the one being edited. Rewriting its value
-                ' inside ValidateEntry raises this event again.
+                ' Validates the current cell, which is the one being edited.
                 Dim cell As DataGridViewCell = .CurrentCell
                 ValidateData(cell)
                 .CurrentCell = cell
             End With
+            Validating = False
         End If
     End Sub
 
