@@ -23,4 +23,28 @@ Public Class ConfigTests
                   Assert.Empty(demo.ChannelsPool)
               End Sub)
     End Sub
+
+    <Fact>
+    Public Sub MissingOrShortSettingsFallBackToDefaults()
+        P.Run(Sub()
+                  Dim demo As New BelmeRix.FormMain With {.SimulationMode = True, .DefaultConfig = "Simulated system channels.txt", .DefaultSettings = "Config test settings.txt"}
+                  Dim grid = BelmeRix.My.MyProject.Forms.FormSettings.dgSettings
+                  Assert.Equal(0, demo.LoadSystemConfig())
+                  Dim ch1 = CType(demo.ChannelsPool(0), BelmeRix.BelmeRixLink)
+                  Try
+                      File.Delete(demo.DefaultConfigDir & demo.DefaultSettings)
+                      Assert.Equal(2, demo.LoadSystemSettings())
+                      Assert.Equal(0.5 * ch1.MaxOvp, ch1.SetOvervoltage, 3)
+                      ' A line of fewer than 15 fields rejects the whole file.
+                      File.WriteAllLines(demo.DefaultConfigDir & demo.DefaultSettings, {"4" & vbTab & "0.3" & vbTab & "0.02"})
+                      ch1.SetOvervoltage = 1
+                      Assert.Equal(2, demo.LoadSystemSettings())
+                      Assert.Equal(0.5 * ch1.MaxOvp, ch1.SetOvervoltage, 3)
+                  Finally
+                      ' The settings window is shared: give it back the running program's rows.
+                      grid.Rows.Clear()
+                      P.Main.LoadSystemSettings()
+                  End Try
+              End Sub)
+    End Sub
 End Class
