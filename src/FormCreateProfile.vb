@@ -154,18 +154,18 @@ Public Class FormCreateProfile
     ' one, which never ends; and it commits a cell of the new row before the row is added, while
     ' that cell still reads empty. Both are skipped: a rewritten value is already valid, and a
     ' value typed into the new row goes unchecked.
-    Dim Validating As Boolean
+    Dim CheckingCell As Boolean
 
     Private Sub dgOutputs_CellValueChanged(sender As Object, e As DataGridViewCellEventArgs) Handles dgCreateProfile.CellValueChanged
-        If Visible And Not Validating And e.RowIndex <> dgCreateProfile.NewRowIndex Then
-            Validating = True
+        If Visible And Not CheckingCell And e.RowIndex <> dgCreateProfile.NewRowIndex Then
+            CheckingCell = True
             With dgCreateProfile
                 ' Validates the current cell, which is the one being edited.
                 Dim cell As DataGridViewCell = .CurrentCell
                 ValidateData(cell)
                 .CurrentCell = cell
             End With
-            Validating = False
+            CheckingCell = False
         End If
     End Sub
 
