@@ -35,8 +35,6 @@ Partial Class ChartControl
         '
         Me.zdGraph.Dock = System.Windows.Forms.DockStyle.Bottom
         Me.zdGraph.IsEnableWheelZoom = False
-        Me.zdGraph.IsEnableHZoom = False
-        Me.zdGraph.IsEnableVZoom = False
         Me.zdGraph.Location = New System.Drawing.Point(0, 66)
         Me.zdGraph.Name = "zdGraph"
         Me.zdGraph.ScrollGrace = 0R
