@@ -115,12 +115,15 @@ Partial Public Class FormMain
         If tsl.ProfileId Then
             Dim tsp As oProfile
             tsp = ProfilePool(tsl.ProfileId - 1)
-            If Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.Cross Then
+            ' The chart shows the cross over its plot area (under Mono Cursor.Current only holds a
+            ' cursor that code set, never the one a control shows).
+            If RtChartET.Cursor = System.Windows.Forms.Cursors.Cross Then
                 ' The offset can only be moved while the channel is not running dynamically.
                 If tsl.Dynamic = False Then
                     Dim x, y As Double
                     Dim p As PointF
-                    p = New PointF(MousePosition.X - ((Me.Cursor.Size.Width / 2) - 3), MousePosition.Y)
+                    ' ReverseTransform takes the chart's own coordinates, not the screen's.
+                    p = RtChartET.PointToClient(MousePosition)
                     RtChartET.GraphPane.ReverseTransform(p, x, y)
                     ' Clamp to a valid sample index of the profile: for 600 samples, x stays
                     ' within 0 to 599.
