@@ -122,7 +122,8 @@ Public Class MeasureSessionTests
         P.Run(Sub()
                   Assert.True(link.Dynamic)
                   Assert.InRange(link.Time, 6 * ticks, 12 * ticks)
-                  Assert.InRange(link.E, 50.0 * (link.Time / ticks), 50.0 * (link.Time / ticks + 2))
+                  ' E moves from the point reached towards the next one (point k is 50 * (k + 1)).
+                  Assert.InRange(link.E, 50.0 * (link.Time / ticks - 1), 50.0 * (link.Time / ticks + 2))
                   Click(P.Main.dgDynamic, 7, 1)
                   held = link.Time
               End Sub)
@@ -191,27 +192,29 @@ Public Class MeasureSessionTests
         Dim f As FormMeasMppRecovery = Nothing
         Dim id As Integer
         P.Run(Sub()
-                  id = LoadProfile("Recovery test", {200, 200, 1000, 1000, 1000, 1000, 300, 300, 300, 300})
+                  ' The simulated tracker holds the output at zero, then ramps to the MPP: about
+                  ' 9 s from here, so the rise is measured from 9 s.
                   P.Main.OutputRelayControl(True, 1)
+                  id = LoadProfile("Recovery test", Enumerable.Repeat(200.0, 10).Concat({1000, 1000, 1000, 300, 300, 300}).ToArray)
                   f = BelmeRix.My.MyProject.Forms.FormMeasMppRecovery
                   f.Show()
                   f.cbCurves.SelectedItem = "Recovery curve"
                   f.cbProfiles.SelectedItem = "Recovery test"
                   f.btChanNone.PerformClick()
                   CType(f.fpChannels.Controls(0), CheckBox).Checked = True
-                  f.udTriggerRise.Value = 1 : f.udMaxRise.Value = 2
-                  f.udTriggerFall.Value = 5 : f.udMaxFall.Value = 2
+                  f.udTriggerRise.Value = 9 : f.udMaxRise.Value = 2
+                  f.udTriggerFall.Value = 12 : f.udMaxFall.Value = 2
                   f.btSTART.PerformClick()
                   Assert.Equal("BUSY", f.btSTART.Text)
                   Assert.True(CType(P.Main.ChannelsPool(0), BelmeRixLink).Dynamic)
                   ' Rules the START button rests on, checked against the running channel.
                   Assert.Equal(8, P.Main.MpptMeasValidate())
-                  P.Main.MpptMeasTrigFall = 3 * P.Main.CurveTicks
+                  P.Main.MpptMeasTrigFall = 11 * P.Main.CurveTicks
                   Assert.Equal(4, P.Main.MpptMeasValidate())
-                  P.Main.MpptMeasTrigFall = 5 * P.Main.CurveTicks
+                  P.Main.MpptMeasTrigFall = 12 * P.Main.CurveTicks
               End Sub)
         Dim done As Boolean
-        For i = 1 To 30
+        For i = 1 To 40
             Thread.Sleep(500)
             P.Run(Sub() done = f.btSTART.Text = "START")
             If done Then Exit For
@@ -319,15 +322,19 @@ Public Class MeasureSessionTests
     ''' </summary>
     <Fact>
     Public Sub TestSessionStoredAndRestored()
+        ' Curves other tests imported without a file would stop the restore.
+        P.Run(Sub() P.Main.RemoveAllCurves())
         File.Delete(P.Main.DefaultCurveDir & "Session curve.crv")
         Assert.Equal("0,""No error""", Scpi("CURV:VI 40,10;MPP 32,9.2;ADD 'Session curve'", "SYST:ERR?"))
         Dim session = P.Main.DefaultSessionsDir & "Test session.xml"
         P.Run(Sub()
-                  ' Curves other tests imported without a file would stop the restore.
-                  P.Main.RemoveAllCurves()
                   Dim id = LoadProfile("Session test", {100, 500, 900})
                   Dim curve = P.Main.CurvePool.Cast(Of FormMain.oCurve).ToList.FindIndex(Function(c) c.CurveName = "Session curve") + 1
+                  ' As a curve and a profile dropped on the tile of channel 1.
+                  Dim tile As Object = P.Main.ChannelsPanel.Controls(1)
+                  tile.CurveNum = curve
                   P.Main.ExecuteCurve(curve, 1, True)
+                  tile.ProfNum = id
                   P.Main.AssignProfile(id, 1)
                   CType(P.Main.ChannelsPool(1), BelmeRixLink).E = 640
                   Assert.True(P.Main.StoreSession(session))
@@ -355,9 +362,12 @@ Public Class MeasureSessionTests
     Public Sub ResetAndAbout()
         Dim f As FormDatalogging = Nothing
         Dim name = "Reset log " & P.Main.GetTimeStamp
+        ' The relay closes a few cycles after the request; a request still pending is not undone.
+        P.Run(Sub() P.Main.OutputRelayControl(True, 2))
+        Thread.Sleep(1500)
+        Assert.Equal("ON", Scpi("OUTP? (@2)"))
         P.Run(Sub()
                   LoadProfile("Reset test", {100, 200})
-                  P.Main.OutputRelayControl(True, 2)
                   f = BelmeRix.My.MyProject.Forms.FormDatalogging
                   f.Show()
                   f.tbFileName.Text = name
