@@ -16,59 +16,15 @@ Public Class FormScope
         End If
     End Sub
 
+    ''' <summary>
+    ''' The pane of the I-V chart, with voltage and current traces keyed "V" and "I" (the keys
+    ''' WriteWaveform uses) and a time axis.
+    ''' </summary>
     Public Sub InitScope(ByVal Pane As GraphPane)
-
-        Dim myCurve As LineItem
-        Dim myCurve2 As LineItem
-
-        Pane.Title.IsVisible = True
-        Pane.Title.Text = "Oscilloscope"
-        Pane.Title.FontSpec.Size = FormMain.ChartsTitleFontSize
-        Pane.Fill.Color = BackColor
-        Pane.Border.Color = Color.LightGray
-        Pane.IsFontsScaled = False
+        FormMain.InitPaneIVPCurve(Pane, "Oscilloscope")
         Pane.Legend.IsVisible = False
-        ' "V" and "I" are the keys WriteWaveform uses to find the traces.
-        myCurve = New LineItem("V")
-        myCurve2 = New LineItem("I")
-        Pane.CurveList.Add(myCurve)
-        Pane.CurveList.Add(myCurve2)
-        ' Current goes on the right-hand axis so volts and amps scale separately.
-        myCurve2.IsY2Axis = True
-
-        myCurve.Color = Color.Cyan
-        myCurve.Line.Width = 2
-        myCurve.Line.IsAntiAlias = True
-        myCurve.Line.IsOptimizedDraw = True
-        myCurve.Symbol.IsVisible = False
-        myCurve2.Color = Color.Red
-        myCurve2.Line.Width = 2
-        myCurve2.Line.IsAntiAlias = True
-        myCurve2.Line.IsOptimizedDraw = True
-        myCurve2.Symbol.IsVisible = False
-
-        Pane.XAxis.MajorGrid.IsVisible = True
-        Pane.YAxis.MajorGrid.IsVisible = True
-        Pane.XAxis.MajorGrid.Color = Color.White
-        Pane.YAxis.MajorGrid.Color = Color.White
-        Pane.YAxis.MajorTic.IsOpposite = False
-        Pane.YAxis.MinorTic.IsOpposite = False
-        Pane.Y2Axis.IsVisible = True
-        Pane.Y2Axis.MajorTic.IsOpposite = False
-        Pane.Y2Axis.MinorTic.IsOpposite = False
-
-        Pane.YAxis.Scale.FontSpec.FontColor = Color.Blue
-        Pane.YAxis.Title.FontSpec.FontColor = Color.Blue
-        Pane.YAxis.Scale.FontSpec.Size = FormMain.ChartsFontSize
-        Pane.YAxis.Title.FontSpec.Size = FormMain.ChartsFontSize
-        Pane.Y2Axis.Scale.FontSpec.FontColor = Color.Red
-        Pane.Y2Axis.Title.FontSpec.FontColor = Color.Red
-        Pane.Y2Axis.Scale.FontSpec.Size = FormMain.ChartsFontSize
-        Pane.Y2Axis.Title.FontSpec.Size = FormMain.ChartsFontSize
-        Pane.XAxis.Scale.FontSpec.FontColor = Color.Blue
-        Pane.XAxis.Title.FontSpec.FontColor = Color.Blue
-        Pane.XAxis.Scale.FontSpec.Size = FormMain.ChartsFontSize
-        Pane.XAxis.Title.FontSpec.Size = FormMain.ChartsFontSize
+        Pane.CurveList(0).Label.Text = "V"
+        Pane.CurveList(1).Label.Text = "I"
 
         ' The unit takes a sample every ScopeSampling base periods (1 + lbHor.SelectedIndex).
         Pane.XAxis.Title.Text = "Time (sample periods)"
@@ -76,11 +32,7 @@ Public Class FormScope
         Pane.Y2Axis.Title.Text = "Current (A)"
         Pane.XAxis.Scale.Min = 0
         lbHor.SelectedIndex = 0
-
-        Pane.Chart.Fill = New Fill(Color.DarkSlateBlue, Color.Black, 45.0F)
-
         Pane.AxisChange()
-
     End Sub
 
     ''' <summary>
