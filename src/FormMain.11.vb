@@ -408,7 +408,8 @@ Partial Public Class FormMain
             FormStartup.Close()
             FormStartup.Update()
             MsgBox("This computer has no active network connections." & Chr(10) & "Check network cables and network configuration. See user manual for details.", MsgBoxStyle.Critical, "BelmeRix Startup")
-            Me.Close()
+            ' Closed once Load has returned: Mono's run loop shows the form after Load, even a closed one.
+            Me.BeginInvoke(New MethodInvoker(AddressOf Me.Close))
             Exit Sub
         End If
 
@@ -424,7 +425,7 @@ Partial Public Class FormMain
             MsgBox("Corrupted system configuration table." & Chr(13) & Chr(10) & "Click OK to create a new system configuration table.", MsgBoxStyle.Exclamation, "System initialization")
         ElseIf res = 6 Then
             MsgBox("One or more simulators need a firmware update to work with this software release." & Chr(13) & Chr(10) & "Click OK to close. Run the PV Firmware Updater utility and try again.", MsgBoxStyle.Critical, "System initialization")
-            Me.Close()
+            Me.BeginInvoke(New MethodInvoker(AddressOf Me.Close))
             Exit Sub
 
         End If
