@@ -14,7 +14,7 @@ Public Class DemoProgram
     Public Sub New()
         Dim loaded As New ManualResetEvent(False)
         Dim form As BelmeRix.FormMain = Nothing
-        ' xdotool holds keys only while it runs: it is ended once the form is shown.
+        ' xdotool holds keys only while it runs: it is ended once the form is shown, and the keys released.
         Dim keys As Process = Process.Start("xdotool", "keydown shift keydown ctrl sleep 60 keyup ctrl keyup shift")
         Thread.Sleep(500)
         UiThread = New Thread(Sub()
@@ -27,6 +27,7 @@ Public Class DemoProgram
         UiThread.Start()
         loaded.WaitOne(60000)
         keys.Kill()
+        Process.Start("xdotool", "keyup ctrl keyup shift").WaitForExit()
         Main = form
     End Sub
 
