@@ -79,6 +79,15 @@ Public Class HardwareTests
     Public Sub UnitWithOlderFirmwareThanTheMinimumStopsTheStart()
         Dim hw As FormMain = Start("127.0.0.15" & vbTab & "02-00-7F-00-00-0F" & vbTab & "PVSIM32 M003 Rev1.90")
         P.Run(Sub() Assert.Equal(6, hw.LoadSystemConfig()))
+        ' Started as the program starts (on a port of its own: the demo program holds 5025): the
+        ' user confirms the message, then the form closes.
+        hw.ScpiPort = 0
+        Process.Start("xdotool", "search --sync --name ""System initialization"" sleep 0.5 key Return")
+        P.Run(Sub() hw.Show())
+        P.Run(Sub()
+                  Assert.True(hw.IsDisposed)
+                  BelmeRix.My.MyProject.Forms.FormStartup.Close()
+              End Sub)
     End Sub
 
     <Fact>
