@@ -82,7 +82,7 @@ Public Class HardwareTests
         ' Started as the program starts (on a port of its own: the demo program holds 5025): the
         ' user confirms the message, then the form closes.
         hw.ScpiPort = 0
-        Process.Start("xdotool", "search --sync --name ""System initialization"" sleep 0.5 key Return")
+        Process.Start("xdotool", "search --sync --name ""System initialization"" windowfocus --sync key Return")
         P.Run(Sub() hw.Show())
         P.Run(Sub()
                   Assert.True(hw.IsDisposed)
