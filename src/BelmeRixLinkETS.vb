@@ -495,10 +495,10 @@ Public Class BelmeRixLinkETS_LIN
         buf(4) = val And &HFF
         buf(5) = (val >> 8) And &HFF
 
-        uval = (SetCurrent - IadcOffset) / IadcGain
+        val = (SetCurrent - IadcOffset) / IadcGain
         val = val And &HFFFF
-        buf(6) = uval And &HFF
-        buf(7) = (uval >> 8) And &HFF
+        buf(6) = val And &HFF
+        buf(7) = (val >> 8) And &HFF
 
         val = (SetOvervoltage - VadcOffset) / VadcGain
         val = val And &HFFFF
@@ -555,7 +555,7 @@ Public Class BelmeRixLinkETS_LIN
         End If
         buf = uc.Receive(recv_ep)
         lenb = buf.Length
-        If lenb < 13 Then
+        If lenb < 15 Then
             Status = 64
             LogErrors()
             Exit Sub
