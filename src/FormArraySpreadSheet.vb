@@ -122,7 +122,7 @@ Public Class FormArraySpreadSheet
         If e.KeyData = (Keys.V Or Keys.Control) Then
             Dim sMultiSelectable As String = My.Computer.Clipboard.GetText
             If sMultiSelectable <> Nothing Then
-                Dim str() As String = sMultiSelectable.Split(Chr(13))
+                Dim str() As String = sMultiSelectable.TrimEnd(Chr(13), Chr(10)).Split(Chr(13))
                 Dim cells As DataGridViewSelectedCellCollection = dgArray.SelectedCells
                 Dim idx As Integer
                 ' One value fills every editable selected cell, and several values must match the
