@@ -287,7 +287,8 @@ Public Class FormCreateProfile
         Dim rampE, rampT, dwellE, dwellT As Double
         Dim incE, incT As Double
         Dim LineNo As Integer
-        Dim LoopTarget, LoopRepeat, LoopCounter As Integer
+        Dim LoopTarget, LoopRepeat As Integer
+        Dim LoopCounters(dgCreateProfile.Rows.Count - 1) As Integer
         Dim ProfileE, ProfileT As New ArrayList
         Dim Profile As String
         Dim MyProfile As StreamWriter
@@ -350,15 +351,15 @@ Public Class FormCreateProfile
                 LoopTarget = dgCreateProfile.Rows(LineNo).Cells("Go_To").Value
                 LoopRepeat = dgCreateProfile.Rows(LineNo).Cells("Repeat").Value
                 If LoopRepeat > 1 Then
-                    If LoopCounter = 0 Then
-                        LoopCounter = LoopRepeat
+                    If LoopCounters(LineNo) = 0 Then
+                        LoopCounters(LineNo) = LoopRepeat
                     End If
-                    If LoopCounter > 1 Then
-                        LoopCounter -= 1
+                    If LoopCounters(LineNo) > 1 Then
+                        LoopCounters(LineNo) -= 1
                         ' LineNo is zero-based, while Go_To holds a one-based line number.
                         LineNo = LoopTarget - 1
                     Else
-                        LoopCounter = 0
+                        LoopCounters(LineNo) = 0
                         LineNo += 1
                         If LineNo = dgCreateProfile.Rows.Count Then Exit Do
                     End If
@@ -396,6 +397,7 @@ Public Class FormCreateProfile
             Next
         Catch ex As Exception
             MsgBox("System error. Could not write to disk.", vbCritical, "Store profile table")
+            If MyProfile IsNot Nothing Then MyProfile.Close()
             Exit Sub
         End Try
         MyProfile.Close()
