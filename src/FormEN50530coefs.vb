@@ -40,7 +40,7 @@ Public Class FormEN50530coefs
         MsgBox("Data successfully stored.", MsgBoxStyle.Information, "Store EN50530 coefficients on disk")
     End Sub
     Public Sub LoadCoefs()
-        Dim cfile As IO.StreamReader
+        Dim cfile As IO.StreamReader = Nothing
         Try
             cfile = IO.File.OpenText(FormMain.DefaultConfigDir & FormMain.EN50530CoefsFile)
             For i As Integer = 0 To FormMain.En50530_Coefs.Length - 1
@@ -51,6 +51,8 @@ Public Class FormEN50530coefs
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Critical, "Load EN50530 coefficients from disk")
             Exit Sub
+        Finally
+            If cfile IsNot Nothing Then cfile.Close()
         End Try
         Dim ctrl
         For Each ctrl In gbCoefs.Controls
