@@ -400,8 +400,8 @@ Partial Public Class FormMain
                 ' Each plotted point takes the time of the first sample in its block.
                 x(i) = profile.Time(i * lstPnt)
                 For j = 0 To lstPnt - 1
-                    et(i) += profile.E(i * lstPnt)
-                    tt(i) += profile.T(i * lstPnt)
+                    et(i) += profile.E(Math.Min(i * lstPnt + j, points - 1))
+                    tt(i) += profile.T(Math.Min(i * lstPnt + j, points - 1))
                 Next
                 ' The sums are divided by the block size lstPnt.
                 et(i) /= lstPnt
