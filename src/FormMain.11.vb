@@ -190,6 +190,7 @@ Partial Public Class FormMain
         xExtent = RtChartET.GraphPane.XAxis.Scale.Max - RtChartET.GraphPane.XAxis.Scale.Min
         Dim tsl As BelmeRixLink
         tsl = ChannelsPool(CurrentChannel - 1) 'Load tsl from current channel
+        If tsl.ProfileId = 0 Then Exit Sub
         Dim tsp As oProfile
         tsp = ProfilePool(tsl.ProfileId - 1)
         ' Zoom is undone when the visible time span is under 5% of the profile length. Example:
@@ -275,6 +276,7 @@ Partial Public Class FormMain
         Catch Ex As Exception
             ' On any read or conversion error the count is 0; rows added before the error stay in
             ' the grid.
+            If sr IsNot Nothing Then sr.Close()
             Return 0
         End Try
 
@@ -528,11 +530,13 @@ Partial Public Class FormMain
 
 
         ' Only a warning; startup continues at any DPI.
-        If CInt(Me.CreateGraphics().DpiX) <> 96 Then
-            MsgBox("Text cannot be displayed correctly due to" & Chr(10) &
-                   "non-standard DPI settings on this computer." & Chr(10) &
-                   "Please click OK and follow the instructions to change DPI settings.", MsgBoxStyle.Exclamation, "Display resolution")
-        End If
+        Using g As Graphics = Me.CreateGraphics()
+            If CInt(g.DpiX) <> 96 Then
+                MsgBox("Text cannot be displayed correctly due to" & Chr(10) &
+                       "non-standard DPI settings on this computer." & Chr(10) &
+                       "Please click OK and follow the instructions to change DPI settings.", MsgBoxStyle.Exclamation, "Display resolution")
+            End If
+        End Using
 
         ' These dialogs open after the startup form is closed and after the hardware thread has
         ' started.
