@@ -40,10 +40,10 @@ Partial Public Class FormMain
             ' later ones are skipped, and the numbering is refreshed before leaving.
             For Count = 0 To fileDlg.SafeFileNames.Length - 1
                 li = New oProfile
-                ' Parts(0) is the text before the first dot and becomes the profile name. Parts(1)
-                ' is the text after the first dot and is checked as the extension.
-                Parts = Split(fileDlg.SafeFileNames(Count), ".")
-                Parts2 = Split(fileDlg.FileNames(Count), ".")
+                ' Parts(0) is the text before the last dot and becomes the profile name. Parts(1)
+                ' is the text after the last dot and is checked as the extension.
+                Parts = New String() {System.IO.Path.GetFileNameWithoutExtension(fileDlg.SafeFileNames(Count)), Mid(System.IO.Path.GetExtension(fileDlg.SafeFileNames(Count)), 2)}
+                Parts2 = New String() {System.IO.Path.ChangeExtension(fileDlg.FileNames(Count), Nothing)}
                 li.Name = Parts(0)
                 ' Parts2(0) is cut back to the folder of the file. For "C:\Prof\day1.irtp",
                 ' "C:\Prof\day1" loses the 4 characters of "day1" and becomes "C:\Prof\".
