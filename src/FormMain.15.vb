@@ -44,7 +44,7 @@ Partial Public Class FormMain
         Dim max As Integer = CInt(Int(ChannelsPool.Count / 2)) 'Nel caso di un canale dispari faccio 1 solo gruppo
         If max = 0 Then max = 1
 
-        If Val(ScpiParams(0)) > max Then 'Errore 015 tentativo di configurare troppi gruppi
+        If Not IsNumeric(ScpiParams(0)) OrElse Val(ScpiParams(0)) < 1 OrElse Val(ScpiParams(0)) > max Then 'Errore 015 tentativo di configurare troppi gruppi
             ScpiAddError(15)
             Exit Sub
         End If
@@ -105,7 +105,7 @@ Partial Public Class FormMain
         Dim max As Integer = CInt(Int(ChannelsPool.Count / 2))  'Nel caso di un canale dispari faccio 1 solo gruppo
         If max = 0 Then max = 1
 
-        If Val(ScpiParams(0)) > max Then 'Errore 015 tentativo di configurare troppe serie
+        If Not IsNumeric(ScpiParams(0)) OrElse Val(ScpiParams(0)) < 1 OrElse Val(ScpiParams(0)) > max Then 'Errore 015 tentativo di configurare troppe serie
             ScpiAddError(15)
             Exit Sub
         End If
