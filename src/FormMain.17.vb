@@ -316,7 +316,7 @@ Partial Public Class FormMain
                 ScpiAddError(15)
                 Exit Sub
             End If
-            If .CalcArray(ScpiSuffix(1), ScpiSuffix(2) - 1).Diode Then
+            If Not .CalcArray(ScpiSuffix(1), ScpiSuffix(2) - 1).Diode Then
                 Resp = "YES"
             Else
                 Resp = "NO"
@@ -748,6 +748,11 @@ Partial Public Class FormMain
         End If
         Dim oLocalChan As BelmeRixLink
         Dim AverageEx As Integer = ScpiParams(0)
+        If AverageEx < 0 Or AverageEx > AvgValuesSG.Length - 1 Then
+            ScpiAddError(15)
+            Exit Sub
+        End If
+        ' Every listed channel is checked before any of them is changed.
         For i = 0 To ChannelsPool.Count - 1
             If ChannelList(i) Then
                 oLocalChan = ChannelsPool(i)
@@ -758,6 +763,13 @@ Partial Public Class FormMain
                             Exit Sub
                         End If
                     End If
+                End If
+            End If
+        Next
+        For i = 0 To ChannelsPool.Count - 1
+            If ChannelList(i) Then
+                oLocalChan = ChannelsPool(i)
+                If oLocalChan.MaxVoc > 0 Then
                     SetGroupAVG(i, AvgValuesSG(AverageEx))
                     FormSettings.dgSettings.Rows(i).Cells("Avg").Value = AvgValuesSG(AverageEx)
                 End If
