@@ -1025,6 +1025,10 @@ Partial Public Class FormMain
 
         Prated = CType(ScpiParams(0), Double)
         Vrated = CType(ScpiParams(1), Double)
+        If Prated <= 0 Or Vrated <= 0 Then
+            ScpiAddError(15)
+            Exit Sub
+        End If
 
         Dim crv As oCurve = Nothing
 
