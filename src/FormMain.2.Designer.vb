@@ -999,7 +999,7 @@ Partial Class FormMain
         Me.Backward.HeaderText = ""
         Me.Backward.Name = "Backward"
         Me.Backward.Resizable = System.Windows.Forms.DataGridViewTriState.[False]
-        Me.Backward.Text = ChrW(&HF03B)
+        Me.Backward.Text = ChrW(&HF037)
         Me.Backward.ToolTipText = "Step backward"
         Me.Backward.Width = 30
         '
