@@ -67,7 +67,7 @@ Partial Public Class FormMain
                     ' Propagate the action to the other channels in the group
                     For Each MemberId As Object In .GroupChannelList
                         With CType(ChannelsPool(CType(MemberId, Integer)), BelmeRixLink)
-                            If .ProfileId = 0 Then Exit Sub
+                            If .ProfileId = 0 Then Continue For
                             If ColIndex = 6 Then
                                 ' Start sim
                                 If .Dynamic = False Then
@@ -99,10 +99,10 @@ Partial Public Class FormMain
                                     ' channel's offset point.
                                     .Time -= (CurveTicks * .Speed)
                                     If .Time < .Offset * CurveTicks Then .Time = .Offset * CurveTicks
-                                    UpdateTimerDisplay(RowIndex)
+                                    UpdateTimerDisplay(MemberId + 1)
                                     ' Dividing by CurveTicks turns ticks back into a profile point
                                     ' index for the marker.
-                                    If RowIndex = CurrentChannel Then ShowTimeMarker(.Time / CurveTicks)
+                                    If MemberId + 1 = CurrentChannel Then ShowTimeMarker(.Time / CurveTicks)
                                 End If
                             End If
                             ' Position +++
@@ -112,16 +112,16 @@ Partial Public Class FormMain
                                     ' The upper limit is the last profile point. With 1441 points
                                     ' and CurveTicks = 10, Time stops at 14400.
                                     If .Time > CurveTicks * (ProfilePool(.ProfileId - 1).E.Length - 1) Then .Time = (CurveTicks * (ProfilePool(.ProfileId - 1).E.Length - 1))
-                                    UpdateTimerDisplay(RowIndex)
-                                    If RowIndex = CurrentChannel Then ShowTimeMarker(.Time / CurveTicks)
+                                    UpdateTimerDisplay(MemberId + 1)
+                                    If MemberId + 1 = CurrentChannel Then ShowTimeMarker(.Time / CurveTicks)
                                 End If
                             End If
                             ' Offset
                             If ColIndex = 5 Then
                                 If Not .Dynamic Then
                                     .Time = .Offset * CurveTicks
-                                    UpdateTimerDisplay(RowIndex)
-                                    If RowIndex = CurrentChannel Then ShowTimeMarker(.Time / CurveTicks)
+                                    UpdateTimerDisplay(MemberId + 1)
+                                    If MemberId + 1 = CurrentChannel Then ShowTimeMarker(.Time / CurveTicks)
                                 End If
                             End If
                         End With
