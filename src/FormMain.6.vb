@@ -215,13 +215,13 @@ Partial Public Class FormMain
         ds.Tables.Add(dtSettings)
         ds.Tables.Add(dtOutputs)
 
-        Dim sw As Stream
+        Dim sw As Stream = Nothing
         Try
             sw = File.Create(Path)
             ds.WriteXml(sw)
             sw.Close()
         Catch ex As Exception
-
+            If sw IsNot Nothing Then sw.Close()
             Return Result
         End Try
         Result = True
@@ -239,12 +239,13 @@ Partial Public Class FormMain
         Dim NumOfSTrings(1) As Integer 'number of strings in array
         Dim ds As New DataSet
         ds.RemotingFormat = SerializationFormat.Xml
-        Dim sr As Stream
+        Dim sr As Stream = Nothing
         Try
             sr = File.OpenRead(Path)
             ds.ReadXml(sr)
             sr.Close()
         Catch ex As Exception
+            If sr IsNot Nothing Then sr.Close()
             ' A file that cannot be read returns before anything is reset, so the current session
             ' stays as it was.
             Return 1
