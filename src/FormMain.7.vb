@@ -177,6 +177,7 @@ Partial Public Class FormMain
                 slave.PSmode = pval
                 slave.SetVoltage = 0
                 slave.SetCurrent = 0
+                If slave.PSmode Then slave.cc_flag = False Else slave.cc_flag = True
             Next
         Else
             If chan.GroupStatus = 0 Then
