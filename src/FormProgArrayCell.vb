@@ -99,15 +99,20 @@ Public Class FormProgArrayCell
         ' Val reads '.' as the decimal point, stops at the first non-numeric character and gives 0
         ' for text with no number.
         tbE.Text = Val(tbE.Text).ToString("0.0")
+        Dim textE As String = tbE.Text
         ' CInt rounds to the nearest integer with halves to even, so 24.5 becomes 24. The trackbar
-        ' only accepts 0 to 1999.
+        ' only accepts 0 to 1999. Its ValueChanged writes the rounded value into the text, so the
+        ' text is put back and the fraction reaches the array.
         tbarE.Value = CInt(Val(tbE.Text))
+        tbE.Text = textE
 
         If Val(tbT.Text) > FormMain.MaxTemp Then tbT.Text = FormMain.MaxTemp.ToString("0.00")
         If Val(tbT.Text) < FormMain.MinTemp Then tbT.Text = FormMain.MinTemp.ToString("0.00")
         tbT.Text = Val(tbT.Text).ToString("0.00")
+        Dim textT As String = tbT.Text
         ' The temperature trackbar only accepts -100 to 100.
         tbarT.Value = CInt(Val(tbT.Text))
+        tbT.Text = textT
 
         'assegna agli oggetti
         Dim J, I As Integer
