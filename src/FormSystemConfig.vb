@@ -284,6 +284,7 @@ Public Class FormSystemConfig
             SettingsFile = File.CreateText(FormMain.DefaultConfigDir & FormMain.DefaultSettings)
         Catch ex As Exception
             Dim silent_end As Integer = MsgBox("System error. Could not write to disk.", MsgBoxStyle.Critical, "Store configuration table")
+            If ConfigFile IsNot Nothing Then ConfigFile.Close()
             Exit Sub
         End Try
 
