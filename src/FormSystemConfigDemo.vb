@@ -123,6 +123,7 @@ Public Class FormSystemConfigDemo
             myFile = File.CreateText(FormMain.DefaultConfigDir & FormMain.DefaultConfig)
             mySettingsFile = File.CreateText(FormMain.DefaultConfigDir & FormMain.DefaultSettings)
         Catch ex As Exception
+            If myFile IsNot Nothing Then myFile.Close()
             MsgBox("System error. Could not write to disk.", MsgBoxStyle.Critical, "Store configuration table")
             Return
         End Try
