@@ -27,6 +27,8 @@ Public Class TileControl_HPW
     Public ButtonStatus As Integer
     Public ButtonTimer As Integer
     Public OutputRelay As Boolean
+    Private ReadOnly ButtonFontLarge As New Font("Arial", 18, FontStyle.Bold)
+    Private ReadOnly ButtonFontSmall As New Font("Arial", 11, FontStyle.Bold)
 
     Private Sub btOFF_Click(sender As Object, e As EventArgs) Handles btOFF.Click
         ' Only sends the request. The button colours follow the OutputRelay field, which is set
@@ -197,9 +199,9 @@ Public Class TileControl_HPW
         If ButtonStatus = 1 Then
             lbONOFF.BackColor = Color.Orange
             lbONOFF.Text = "<< >>"
-            lbONOFF.Font = New Font("Arial", 18, FontStyle.Bold)
+            lbONOFF.Font = ButtonFontLarge
         Else
-            lbONOFF.Font = New Font("Arial", 11, FontStyle.Bold)
+            lbONOFF.Font = ButtonFontSmall
             If PowerSupplyOn Then
                 lbONOFF.BackColor = Color.SeaGreen
                 lbONOFF.Text = "PS" & vbLf & "READY"
