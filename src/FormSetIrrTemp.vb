@@ -55,13 +55,18 @@ Public Class FormSetIrrTemp
         If Val(tbE.Text) > FormMain.MaxIrradiance Then tbE.Text = FormMain.MaxIrradiance.ToString("0.0")
         If Val(tbE.Text) < 0 Then tbE.Text = "0.0"
         tbE.Text = Val(tbE.Text).ToString("0.0")
-        ' MaxIrradiance must not exceed 1999, or the track bar rejects the value.
+        Dim textE As String = tbE.Text
+        ' MaxIrradiance must not exceed 1999, or the track bar rejects the value. Its ValueChanged
+        ' writes the rounded value into the text, so the text is put back and the fraction is sent.
         tbarE.Value = CInt(Val(tbE.Text))
+        tbE.Text = textE
 
         If Val(tbT.Text) > FormMain.MaxTemp Then tbT.Text = FormMain.MaxTemp.ToString("0.00")
         If Val(tbT.Text) < FormMain.MinTemp Then tbT.Text = FormMain.MinTemp.ToString("0.00")
         tbT.Text = Val(tbT.Text).ToString("0.00")
+        Dim textT As String = tbT.Text
         tbarT.Value = CInt(Val(tbT.Text))
+        tbT.Text = textT
 
         Dim mini As Integer
         Dim maxi As Integer
