@@ -85,6 +85,14 @@ Public Class ScpiTests
         Assert.Equal("2,3", Ask("ARR:SIZE 2,3;SIZE?"))
         Assert.Equal("0", Ask("STAT:OPER:COND?"))
         Assert.Equal("4,8", Ask("SENS:AVER 2,(@1);AVER 3,(@2);AVER? (@1,2)"))
+        ' Past the table, or past 5 with the DC channel 3 in the list: refused, and no channel changed.
+        Assert.Equal("-222,""Data out of range""", ErrorAfter("SENS:AVER 8,(@1)"))
+        Assert.Equal("-222,""Data out of range""", ErrorAfter("SENS:AVER 6,(@1,3)"))
+        Assert.Equal("4", Ask("SENS:AVER? (@1)"))
+        ' A module's bypass diode reads back as it was set.
+        Assert.Equal("0,""No error""", ErrorAfter("ARR:ADD 'Diodes';:SOUR:ARR 'Diodes',(@3);:SOUR3:ARR:MOD1:DIO ON"))
+        Assert.Equal("YES", Ask("SOUR3:ARR:MOD1:STR2:DIO?"))
+        Assert.Equal("A.0", Ask("ARR:DEL 'Diodes';:SOUR:ARR? (@3)"))
         ' No profile on channel 1: the trigger cannot run, the abort finds nothing running.
         Assert.Equal("-200,""Execution error""", ErrorAfter("TRIG:TRAN (@1)"))
         Assert.Equal("-221,""Operation not allowed""", ErrorAfter("ABOR:TRAN (@1)"))
