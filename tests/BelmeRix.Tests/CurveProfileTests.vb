@@ -180,5 +180,23 @@ Public Class CurveProfileTests
                   IO.File.Delete(dir & "TestProf.irtp")
                   IO.File.Delete(dir & "TestBad.irtp")
               End Sub)
+        ' Computing nested loops: row 2 repeats itself once, row 3 repeats rows 1 to 3 once. The
+        ' name is typed, and loading the new profile is declined.
+        Dim create = BelmeRix.My.MyProject.Forms.FormCreateProfile
+        P.Run(Sub()
+                  create.Show()
+                  create.dgCreateProfile.Rows.Add("", "0", "0", "0", "1", "100", "25", "0", "0")
+                  create.dgCreateProfile.Rows.Add("", "0", "0", "0", "1", "200", "25", "2", "2")
+                  create.dgCreateProfile.Rows.Add("", "0", "0", "0", "1", "300", "25", "1", "2")
+              End Sub)
+        Process.Start("sh", "-c ""xdotool search --sync --name 'Store irradiance profile' windowfocus --sync type Nested; xdotool key Return; sleep 1; xdotool search --sync --name 'Load new profile' windowfocus --sync key Tab space""")
+        Assert.True(P.Main.BeginInvoke(New Action(Sub() create.btCreate.PerformClick())).AsyncWaitHandle.WaitOne(30000))
+        Dim stored = P.Main.DefaultProfileDir & "Nested.irtp"
+        Assert.Equal({"100.0", "200.0", "200.0", "300.0", "100.0", "200.0", "200.0", "300.0"}, IO.File.ReadAllLines(stored).Select(Function(l) l.Split(ControlChars.Tab)(0)))
+        IO.File.Delete(stored)
+        P.Run(Sub()
+                  create.dgCreateProfile.Rows.Clear()
+                  create.Close()
+              End Sub)
     End Sub
 End Class
