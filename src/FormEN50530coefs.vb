@@ -24,7 +24,7 @@ Public Class FormEN50530coefs
                 FormMain.En50530_Coefs(ctrl.tabindex - 1) = ctrl.value
             End If
         Next
-        Dim cfile As IO.StreamWriter
+        Dim cfile As IO.StreamWriter = Nothing
         Try
             cfile = IO.File.CreateText(FormMain.DefaultConfigDir & FormMain.EN50530CoefsFile)
             For i As Integer = 0 To FormMain.En50530_Coefs.Length - 1
@@ -34,6 +34,7 @@ Public Class FormEN50530coefs
             Next
             cfile.Close()
         Catch ex As Exception
+            If cfile IsNot Nothing Then cfile.Close()
             MsgBox(ex.Message, MsgBoxStyle.Critical, "Store EN50530 coefficients on disk")
             Exit Sub
         End Try

@@ -119,7 +119,7 @@ Partial Public Class FormMain
 
     Public Function StoreCurve(ByVal dir As String, ByVal filename As String, ByVal curve As oCurve) As Integer
 
-        Dim curve_file As StreamWriter
+        Dim curve_file As StreamWriter = Nothing
         If Not Directory.Exists(dir) Then Return 1
         If File.Exists(dir & filename & ".crv") Then Return 3
         Try
@@ -130,6 +130,7 @@ Partial Public Class FormMain
             curve_file.WriteLine("{0,11:#0.000000}" & vbTab & "{1,11:#0.000000}" & vbTab & "{2,11:#0.000000}", curve.Vcoef, curve.Pcoef, curve.Kcoef)
             curve_file.Close()
         Catch err As Exception
+            If curve_file IsNot Nothing Then curve_file.Close()
             Return 4
         End Try
         Return 0
@@ -162,8 +163,9 @@ Partial Public Class FormMain
             End If
         Catch err As Exception
             Return 5
+        Finally
+            curve_file.Close()
         End Try
-        curve_file.Close()
         Return 0
     End Function
     Public Sub UpdateCurveNumbers(ByVal panel As FlowLayoutPanel)
@@ -259,8 +261,9 @@ Partial Public Class FormMain
             Loop
         Catch err As Exception
             Return 5
+        Finally
+            profile_file.Close()
         End Try
-        profile_file.Close()
 
         ReDim profile.E(E.Count - 1), profile.T(E.Count - 1), profile.Time(E.Count - 1), profile.Speed(E.Count - 1)
         E.CopyTo(profile.E)
