@@ -93,7 +93,7 @@ Public Class FormAddArray
             'lay gia tri Voc
             vOC = y.Vcurve(0)
             'lay gia tri Isc
-            iSC = y.Icurve(1023)
+            iSC = y.Icurve(FormMain.LAST_POINT)
             'lay gia tri Pmpp
             pMPP = y.Pcurve.Max
             'lay index cua pMPP

@@ -293,7 +293,7 @@ Partial Public Class FormMain
                 For PointNo = 0 To LAST_POINT
                     ' Voltage falls from Voc at index 0 to 0 at index 1023, so current rises with
                     ' the index. For example, Voc 500 V at point 512 gives 249.76 V.
-                    Vcurve(PointNo) = Voc - Voc * PointNo / 1023
+                    Vcurve(PointNo) = Voc - Voc * PointNo / LAST_POINT
                     Icurve(PointNo) = Isc - Io * (Math.E ^ (Vcurve(PointNo) / (Voc * CurveShape)) - 1)
                     Pcurve(PointNo) = Vcurve(PointNo) * Icurve(PointNo)
                 Next

@@ -246,7 +246,7 @@ Partial Class FormMain
             End If
 
             I = 0
-            StepI = MaxI / 1023
+            StepI = MaxI / LAST_POINT
             'calculate currents for every column
             For PointIndex = 0 To LAST_POINT
 
@@ -292,7 +292,7 @@ Partial Class FormMain
             Else
                 'sum currents from differenet strings
                 V = MaxV
-                StepV = MaxV / 1023
+                StepV = MaxV / LAST_POINT
                 For PointIndex = 0 To LAST_POINT
                     I = 0
                     For StringIndex = 0 To strings - 1
