@@ -3,7 +3,7 @@
 ''' </summary>
 Public Class CellControl
 
-    ' Kinds a dragged {kind, number} payload carries (ChartControl, FormMain.12 grids).
+    ' Kinds a dragged {kind, number} payload carries (ChartControl, the grids in FormMain.Menus.vb).
     Enum dragDropType
         Curve = 1
         Profile = 2

@@ -1,5 +1,5 @@
-' Stand-in for the outside SCPI parser library that FormMain.20 calls (namespace SCPI,
-' class SCPIClass.SCPIparser). Written from its callers; not the original library.
+' Stand-in for the outside SCPI parser library that FormMain.TypesAndScpiParsing.vb calls
+' (namespace SCPI, class SCPIClass.SCPIparser). Written from its callers; not the original library.
 '
 ' Parse takes one line and returns its commands one by one: the first with ResetTree True,
 ' each next one (after a ';') when called again with the same line and ResetTree False.

@@ -6,7 +6,7 @@ Partial Public Class FormMain
 
     Public Const HPSP3_MODEL = BelmeRixLink.Models.ETS_LIN, HPSP4_MODEL = BelmeRixLink.Models.HPW
     Public Const VSM_CHANNEL_UNGROUPED = BelmeRixLink.Grouping.GROUP_NONE, VSM_CHANNEL_PARALLELED_POWER = BelmeRixLink.Grouping.GROUP_PARALLEL, VSM_CHANNEL_PARALLELED_CURRENT = BelmeRixLink.Grouping.GROUP_SERIES
-    ' ButtonStatus codes (FormMain.8): 0 off, 1 request pending, 2 on.
+    ' ButtonStatus codes (FormMain.HardwareThread.vb): 0 off, 1 request pending, 2 on.
     Public Const VSM_GENERIC_REQUEST = 1
     ' Inputs bits (PvIn); emergency and HPW over-temperature are active low.
     Public Const INP_EMERGENCY_BITMASK = PvIn.IN4, INP_OVP_BITMASK = PvIn.OVP, INP_FLT_BITMASK = PvIn.FLT, INP_DC_POWER_ON_BITMASK = PvIn.IN1
