@@ -48,7 +48,6 @@ Public Class FormEN50530coefs
                 ' Lines are read back in the same slot order they were written.
                 FormMain.En50530_Coefs(i) = cfile.ReadLine
             Next
-            cfile.Close()
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Critical, "Load EN50530 coefficients from disk")
             Exit Sub

@@ -276,13 +276,10 @@ Partial Public Class FormMain
         Catch Ex As Exception
             ' On any read or conversion error the count is 0; rows added before the error stay in
             ' the grid.
-            If sr IsNot Nothing Then sr.Close()
             Return 0
+        Finally
+            If sr IsNot Nothing Then sr.Close()
         End Try
-
-        If sr IsNot Nothing Then
-            sr.Close()
-        End If
 
         Return parms
 

@@ -243,12 +243,12 @@ Partial Public Class FormMain
         Try
             sr = File.OpenRead(Path)
             ds.ReadXml(sr)
-            sr.Close()
         Catch ex As Exception
-            If sr IsNot Nothing Then sr.Close()
             ' A file that cannot be read returns before anything is reset, so the current session
             ' stays as it was.
             Return 1
+        Finally
+            If sr IsNot Nothing Then sr.Close()
         End Try
 
         ' From here on the live session is being replaced. Any later return of 2 to 7 leaves it
