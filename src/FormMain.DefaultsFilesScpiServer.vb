@@ -304,7 +304,7 @@ Partial Public Class FormMain
                     Np.ProfNum = n + 1
                     Np.Update()
                     dgDynamic.Rows(a + 1).Cells(1).Value = "P" & Np.ProfNum
-                    dgDynamic.Rows(a + 1).Cells(4).Value = SpeedId(n)
+                    dgDynamic.Rows(a + 1).Cells(4).Value = SpeedId(a)
                     Exit For
                 End If
             Next

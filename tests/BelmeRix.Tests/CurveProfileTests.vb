@@ -173,6 +173,11 @@ Public Class CurveProfileTests
                   Dim ch1 As BelmeRixLink = P.Main.ChannelsPool(0)
                   Assert.Equal("TestProf", ch1.ProfileName)
                   Assert.Equal("P" & (n + 1), P.Main.dgDynamic.Rows(1).Cells(1).Value)
+                  ' Channel 2 runs it too, at its own speed, which a refresh of the numbers keeps.
+                  P.Main.AssignProfile(n + 1, 2)
+                  P.Main.dgDynamic.Rows(2).Cells(4).Value = 7
+                  P.Main.UpdateProfileNumbers(P.Main.ProfilePanel)
+                  Assert.Equal(7, CType(P.Main.ChannelsPool(1), BelmeRixLink).Speed)
                   CType(P.Main.ProfilePanel.Controls(n).Controls("cbSelect"), Object).Checked = True
                   P.Main.SelectedToolStripMenuItem.PerformClick()
                   Assert.Equal(n, P.Main.ProfilePool.Count)
