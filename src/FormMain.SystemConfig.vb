@@ -418,6 +418,8 @@ Partial Public Class FormMain
             SettingsFile.Close()
             Return 0
         Else
+            ' Rows added before a short or extra line was met give way to the default rows.
+            FormSettings.dgSettings.Rows.Clear()
             For i = 0 To ChannelsPool.Count - 1
                 LsDev = ChannelsPool(i)
 

@@ -53,5 +53,19 @@ Public Class SettingsTests
                                grid.Rows(0).Cells("PgainI").Value = oldGain
                                grid.Rows(2).Cells("OVP").Value = oldOvp
                            End Sub)
+
+        ' A short second line rejects the file: default rows replace the row read before it.
+        Dim stored = System.IO.File.ReadAllBytes(file)
+        System.IO.File.WriteAllLines(file, {before(0), "4" & vbTab & "0.2500"})
+        P.Run(Sub()
+                  Dim grid = BelmeRix.My.MyProject.Forms.FormSettings.dgSettings
+                  grid.Rows.Clear()
+                  Assert.Equal(2, P.Main.LoadSystemSettings())
+                  Assert.Equal(3, grid.Rows.Count)
+                  Assert.Equal(P.Main.AvgValuesSlew.Length, CType(grid.Rows(0).Cells("SlewRate"), DataGridViewComboBoxCell).Items.Count)
+                  System.IO.File.WriteAllBytes(file, stored)
+                  grid.Rows.Clear()
+                  Assert.Equal(0, P.Main.LoadSystemSettings())
+              End Sub)
     End Sub
 End Class
