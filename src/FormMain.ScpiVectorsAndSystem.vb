@@ -538,8 +538,8 @@ Partial Public Class FormMain
         Next i
 
         ' The loop leaves a comma after every entry, so the last character is cut off: "12,0,34,"
-        ' is sent as "12,0,34". strResponse stays Nothing when no channel is selected, so there is
-        ' nothing to trim in that case.
+        ' is sent as "12,0,34". At least one channel is selected here: the parser takes only
+        ' channels 1 to ChannelsPool.Count, and DefaultChannel selects channel 1 without a list.
         strResponse = Microsoft.VisualBasic.Left(strResponse, strResponse.Length - 1)
         ScpiSocket.Send(System.Text.Encoding.ASCII.GetBytes(strResponse + vbCrLf), SocketFlags.None)
 
